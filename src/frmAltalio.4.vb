@@ -402,7 +402,7 @@ Partial Public Class frmAltalio
         ' Items 0 and 1 prefix the title with the selected label when stock codes are used;
         ' without them only item 0 does. Other items show the entered text alone.
         If Me.tscShowString.SelectedIndex = 0 OrElse Me.tscShowString.SelectedIndex = 1 Then
-            If Me.CommandLineControl.cmbInfo.IsUseStockCode = True Then
+            If CommandLineControl.cmbInfo.IsUseStockCode = True Then
                 textObject.Title = Me.tscShowString.Text & "：" & Me.tstShowString.Text
             Else
                 If Me.tscShowString.SelectedIndex = 0 Then
@@ -418,7 +418,7 @@ Partial Public Class frmAltalio
         textObject.Offset = Me.GetTextObjectOffset(textObject.Title, IconType.Pin)
 
         If Me.tsmiBookmarkIcon.Checked = True Then
-            Dim iconAbs As String = Utils.AddBackslashEndsWith(Me.SystemProperty.MapIconDir, "\") + "Map_Icon.ico"
+            Dim iconAbs As String = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") + "Map_Icon.ico"
             Dim icon As Image = Nothing
             ' DrawText指定のオブジェクトはnullでないとエラーになる
             Using fsIcon As New System.IO.FileStream(iconAbs, System.IO.FileMode.Open, IO.FileAccess.Read)
@@ -464,7 +464,7 @@ Partial Public Class frmAltalio
         ' Without isDraw the object carries only a position, with no title or icon, yet
         ' SetBookMark and the double-click handler can still read it.
         If isDraw Then
-            Dim iconAbs As String = Utils.AddBackslashEndsWith(Me.SystemProperty.MapIconDir, "\") + "Map_Point.ico"
+            Dim iconAbs As String = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") + "Map_Point.ico"
             Using fsIcon As New System.IO.FileStream(iconAbs, System.IO.FileMode.Open, IO.FileAccess.Read)
                 icon = DrawObject.DrawImage(Image.FromStream(fsIcon, False), 16, 16)
                 fsIcon.Close()
@@ -512,7 +512,7 @@ Partial Public Class frmAltalio
 
         textObject.Offset = Me.GetTextObjectOffset(textObject.Title, IconType.GoogleMap)
         If Me.tsmiGoogleMapIcon.Checked = True Then
-            Dim iconAbs As String = Utils.AddBackslashEndsWith(Me.SystemProperty.MapIconDir, "\") + "Map_Google.ico"
+            Dim iconAbs As String = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") + "Map_Google.ico"
             Dim icon As Image
             Using fsIcon As New System.IO.FileStream(iconAbs, System.IO.FileMode.Open, IO.FileAccess.Read)
                 icon = DrawObject.DrawImage(Image.FromStream(fsIcon, False), 32, 32)
@@ -601,12 +601,12 @@ Partial Public Class frmAltalio
                 tsmi = Me.tsmiBookmarkIcon
                 tsmiSub = Me.dropBookmarkIcon
                 overlayID = "PinPoint"
-                iconAbsolutePath = Utils.AddBackslashEndsWith(Me.SystemProperty.MapIconDir, "\") + "Map_Icon.ico"
+                iconAbsolutePath = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") + "Map_Icon.ico"
             Case tsmi Is Me.tsmiGoogleMapIcon, tsmi Is Me.dropGoogleMapIcon
                 tsmi = Me.tsmiGoogleMapIcon
                 tsmiSub = Me.dropGoogleMapIcon
                 overlayID = "GoogleMap"
-                iconAbsolutePath = Utils.AddBackslashEndsWith(Me.SystemProperty.MapIconDir, "\") + "Map_Google.ico"
+                iconAbsolutePath = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") + "Map_Google.ico"
         End Select
 
         ' The check mark is toggled before the overlay loop reads tsmi.Checked.
