@@ -1,29 +1,23 @@
 Imports System.Threading
 ''' <summary>
-''' Shows frmProcess modally on a thread of its own. Every other thread reaches the form only
-''' through Invoke.
+''' Shows frmProcess while the main window loads. It is shown on the calling thread: under Mono's
+''' X11 driver a second thread running a message loop hangs the windows this thread creates.
 ''' </summary>
 Public Class ProcessThread
     Implements IDisposable
 
     Private disposedValue As Boolean
-    Private _thread As Threading.Thread
     Private form As New frmProcess
 
     Public Sub Run()
-        ' Each Sleep gives the worker time to create the form handle. Invoke throws if it runs
-        ' before the handle exists, and the callers only log that.
-        Threading.Thread.Sleep(100)
-        _thread = New System.Threading.Thread(AddressOf StartProcess)
-        _thread.Start()
+        form.Show()
     End Sub
 
     Public Sub EndProcess()
         Try
             If (Not form Is Nothing) Then
                 System.Threading.Thread.Sleep(100)
-                ' Close runs on the form's thread and ends ShowDialog, which lets the worker
-                ' thread finish. Afterwards form is Nothing, so a second EndProcess does nothing.
+                ' Afterwards form is Nothing, so a second EndProcess does nothing.
                 form.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf Close))
             End If
         Catch ex As Exception
@@ -44,10 +38,6 @@ Public Class ProcessThread
 
     Private Sub SendMessage(msg As String)
         form.WriteMessage(msg)
-    End Sub
-
-    Private Sub StartProcess()
-        form.ShowDialog()
     End Sub
 
     Private Sub Close()
