@@ -660,7 +660,10 @@ Partial Public Class frmAltalio
         g = Graphics.FromImage(img)
 
         Me.altalioMap.MapPrint(g, New Rectangle(0, 0, x2, y2), New PointF(1, 1))
-        img.Save(Utils.AddBackslashEndsWith(SystemProperty.MapImageDir, "\") & CommandLineControl.cmbInfo.StockNumber & "p9.jpg", Imaging.ImageFormat.Jpeg)
+        ' Saved through a FileStream: under Mono only managed file access maps the backslashes.
+        Using fsImage As New System.IO.FileStream(Utils.AddBackslashEndsWith(SystemProperty.MapImageDir, "\") & CommandLineControl.cmbInfo.StockNumber & "p9.jpg", System.IO.FileMode.Create)
+            img.Save(fsImage, Imaging.ImageFormat.Jpeg)
+        End Using
         g.Dispose()
         g = Nothing
         img.Dispose()
