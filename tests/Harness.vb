@@ -102,9 +102,14 @@ Friend Module Harness
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function
 
+    ''' <summary>
+    ''' A private field, or a WithEvents one, which VB keeps behind a property of that name.
+    ''' </summary>
     Public Function GetPrivate(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, Flags).GetValue(target)
+        Dim field As FieldInfo = target.GetType().GetField(name, Flags)
+        Return If(field IsNot Nothing, field.GetValue(target), target.GetType().GetProperty(name, Flags).GetValue(target))
     End Function
+
 
     ''' <summary>
     ''' The map objects of form with this ID.
