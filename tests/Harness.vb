@@ -55,6 +55,7 @@ Friend Module Harness
         If folder Is Nothing Then folder = NewAppFolder() Else SystemProperty.AppPath = folder
         Startup(If(args, Sample))
         Dim form As New frmAltalio
+        Cursor.Position = Point.Empty   ' off the map, so that no pointer move rewrites the status bar
         form.Show()
         Pump(Function() form.tsbFindAddress.Enabled)
         Return form
