@@ -99,6 +99,22 @@ Friend Module Harness
         Return message
     End Function
 
+    Public Function Box(ByVal form As frmAltalio, ByVal name As String) As UtilityTextBox
+        Return DirectCast(GetPrivate(form, name), UtilityTextBox)
+    End Function
+
+    ''' <summary>
+    ''' Selects the area x, y, width, height (pixels) through its boxes and 変更.
+    ''' </summary>
+    Public Sub SetArea(ByVal form As frmAltalio, ByVal x As String, ByVal y As String, ByVal width As String, ByVal height As String)
+        form.tsbSelectArea.PerformClick()
+        Box(form, "_utxtX").Text = x
+        Box(form, "_utxtY").Text = y
+        Box(form, "_utxtWidth").Text = width
+        Box(form, "_utxtHeight").Text = height
+        form.tsbChangeArea.PerformClick()
+    End Sub
+
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function

@@ -3,10 +3,6 @@
 ''' </summary>
 Public Class MapTests
 
-    Private Shared Function Box(ByVal form As frmAltalio, ByVal name As String) As UtilityTextBox
-        Return DirectCast(GetPrivate(form, name), UtilityTextBox)
-    End Function
-
     <Fact>
     Public Sub StartUpSearchCentresTheMapWithPinLabelAndStatus()
         Dim form As frmAltalio = OpenMain()
@@ -141,9 +137,7 @@ Public Class MapTests
             Mouse(form, "Up", 228, 135)
             Assert.Equal({"110", "110", "118", "50"}, {Box(form, "_utxtX").Text, Box(form, "_utxtY").Text, Box(form, "_utxtWidth").Text, Box(form, "_utxtHeight").Text})
 
-            Box(form, "_utxtX").Text = "010"
-            Box(form, "_utxtWidth").Text = "30"
-            form.tsbChangeArea.PerformClick()
+            SetArea(form, "010", "110", "30", "50")
             Dim rect As MpgCommon.RectangleLL = DirectCast(Objects(form, "Rectangle").Single(), MpgCustom.RectangleObject).Rect
             Assert.Equal(New Point(10, 160), form.altalioMap.Convert({New MpgCommon.PointLL(rect.X, rect.Y)})(0))
             Assert.Equal(New Point(40, 110), form.altalioMap.Convert({New MpgCommon.PointLL(rect.X + rect.Width, rect.Y + rect.Height)})(0))
@@ -295,10 +289,7 @@ Public Class MapTests
     Public Sub AddMapImageSavesTheSelectedAreaAndCloses()
         Dim form As frmAltalio = OpenMain()
         Try
-            form.tsbSelectArea.PerformClick()
-            Box(form, "_utxtX").Text = "10" : Box(form, "_utxtY").Text = "20"
-            Box(form, "_utxtWidth").Text = "120" : Box(form, "_utxtHeight").Text = "60"
-            form.tsbChangeArea.PerformClick()
+            SetArea(form, "10", "20", "120", "60")
             form.tsmiAddMapImage.PerformClick()
             Assert.True(form.IsDisposed)
             Using saved As Image = Image.FromFile(Path.Combine(SystemProperty.AppPath, "Jpeg", "9", "1001p9.jpg"))

@@ -76,7 +76,7 @@ Public Class PointTests
         form.dropBookmarkTextAlignRight.PerformClick()
         form.dropGoogleMapIcon.PerformClick()
         form.txtGoogelMapText.Text = "登録地点"
-        DirectCast(GetPrivate(form, "_utxtScale"), UtilityTextBox).Text = "2500"
+        Box(form, "_utxtScale").Text = "2500"
         form.status5000.PerformClick()
         form.Width = 1100
         form.Close()

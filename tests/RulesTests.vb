@@ -63,12 +63,7 @@ Public Class RulesTests
     Public Sub RectangleZonesAreTheEdgeBandsAndCorners()
         Dim form As frmAltalio = OpenMain()
         Try
-            form.tsbSelectArea.PerformClick()
-            DirectCast(GetPrivate(form, "_utxtX"), UtilityTextBox).Text = "100"
-            DirectCast(GetPrivate(form, "_utxtY"), UtilityTextBox).Text = "100"
-            DirectCast(GetPrivate(form, "_utxtWidth"), UtilityTextBox).Text = "100"
-            DirectCast(GetPrivate(form, "_utxtHeight"), UtilityTextBox).Text = "50"
-            form.tsbChangeArea.PerformClick()
+            SetArea(form, "100", "100", "100", "50")
             Dim zone = Function(x As Integer, y As Integer) CLng(CallPrivate(form, "GetTransformZone", CLng(x), CLng(y)))
             Assert.Equal({0L, 1L, 2L, 3L, 4L, 5L, 6L, 7L, -1L, -1L},
                          {zone(101, 101), zone(150, 102), zone(198, 101), zone(101, 125), zone(198, 125), zone(102, 148), zone(150, 148), zone(200, 150), zone(150, 125), zone(300, 300)})
@@ -109,15 +104,9 @@ Public Class RulesTests
     Public Sub MapImageOver4096OrUnder1PixelIsRefused()
         Dim form As frmAltalio = OpenMain()
         Try
-            form.tsbSelectArea.PerformClick()
-            DirectCast(GetPrivate(form, "_utxtX"), UtilityTextBox).Text = "0"
-            DirectCast(GetPrivate(form, "_utxtY"), UtilityTextBox).Text = "0"
-            DirectCast(GetPrivate(form, "_utxtWidth"), UtilityTextBox).Text = "5000"
-            DirectCast(GetPrivate(form, "_utxtHeight"), UtilityTextBox).Text = "10"
-            form.tsbChangeArea.PerformClick()
+            SetArea(form, "0", "0", "5000", "10")
             Assert.Equal("矩形の範囲は4096ピクセル以下で選択してください。", Answer(Sub() form.tsbAddMapImage.PerformClick()))
-            DirectCast(GetPrivate(form, "_utxtWidth"), UtilityTextBox).Text = "0"
-            form.tsbChangeArea.PerformClick()
+            SetArea(form, "0", "0", "0", "10")
             Assert.Equal("矩形の範囲は1ピクセル以上で選択してください。", Answer(Sub() form.tsbAddMapImage.PerformClick()))
             Assert.False(form.IsDisposed)
             Assert.Empty(Directory.GetFiles(SystemProperty.AppPath, "*.jpg", SearchOption.AllDirectories))
