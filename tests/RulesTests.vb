@@ -116,6 +116,24 @@ Public Class RulesTests
     End Sub
 
     <Fact>
+    Public Sub BoxesTakeOnlyTheirCharactersAndFormatWhenLeft()
+        Dim press = Function(box As UtilityTextBox, c As Char)
+                        Dim e As New KeyPressEventArgs(c)
+                        CallPrivate(box, "OnKeyPress", e)
+                        Return Not e.Handled
+                    End Function
+        Dim value As New UtilityTextBox With {.AvailableType = UtilityTextBox.EnumAvailableType.UValue, .Text = "35", .LeaveFormat = "#,##0.00"}
+        Assert.Equal({True, False, False, True}, {press(value, "."c), press(value, "a"c), press(value, "-"c), press(value, ChrW(8))})
+        value.Text = "35.6"
+        Assert.False(press(value, "."c))
+        Dim number As New UtilityTextBox With {.AvailableType = UtilityTextBox.EnumAvailableType.Number}
+        Assert.Equal({True, False, False}, {press(number, "7"c), press(number, "."c), press(number, "７"c)})
+        Assert.True(press(New UtilityTextBox, "あ"c))
+        CallPrivate(value, "OnLeave", EventArgs.Empty)
+        Assert.Equal("35.60", value.Text)
+    End Sub
+
+    <Fact>
     Public Sub UnknownSettingGoesStraightIntoTheFile()
         Dim folder As String = NewAppFolder()
         SystemProperty.MapConfigPath = Path.Combine(folder, "system", "x.xml")
