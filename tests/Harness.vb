@@ -136,6 +136,13 @@ Friend Module Harness
     End Function
 
     ''' <summary>
+    ''' The one text object of form with this ID.
+    ''' </summary>
+    Public Function TextObjectOf(ByVal form As frmAltalio, ByVal id As String) As MpgCustom.TextObject
+        Return DirectCast(Objects(form, id).Single(), MpgCustom.TextObject)
+    End Function
+
+    ''' <summary>
     ''' A mouse action on the map at a client pixel, through the map control as Windows Forms raises it.
     ''' </summary>
     Public Sub Mouse(ByVal form As frmAltalio, ByVal what As String, ByVal x As Integer, ByVal y As Integer, Optional ByVal button As MouseButtons = MouseButtons.Left)

@@ -7,7 +7,7 @@ Public Class MapTests
     Public Sub StartUpSearchCentresTheMapWithPinLabelAndStatus()
         Dim form As frmAltalio = OpenMain()
         Try
-            Dim pin As MpgCustom.TextObject = DirectCast(Objects(form, "PinPoint").Single(), MpgCustom.TextObject)
+            Dim pin As MpgCustom.TextObject = TextObjectOf(form, "PinPoint")
             Assert.Equal("物件番号：1001", pin.Title)
             Assert.Equal("東京都千代田区丸の内一丁目9-1", form.statusAddress.Text)
             Assert.StartsWith("緯度：35.6812", form.statusLat.Text)
@@ -55,7 +55,7 @@ Public Class MapTests
             Pump(Function() form.tsbFindAddress.Enabled)
             Assert.Contains("検索結果：大字レベル", form.lblFindAddressLevel.Text)
             Assert.False(form.SplitContainer5.Panel2Collapsed)
-            Assert.NotNull(DirectCast(Objects(form, "Hit").Single(), MpgCustom.TextObject).Icon)
+            Assert.NotNull(TextObjectOf(form, "Hit").Icon)
             CallPrivate(form, "lblFindAddressLevel_Click", form.lblFindAddressLevel, EventArgs.Empty)
             Assert.True(form.SplitContainer5.Panel2Collapsed)
 
@@ -77,7 +77,7 @@ Public Class MapTests
             Box(form, "_utxtLat").Text = "35.689592"
             Box(form, "_utxtLon").Text = "139.691717"
             form.tsbMoveLL.PerformClick()
-            Dim hit As MpgCommon.PointLL = DirectCast(Objects(form, "Hit").Single(), MpgCustom.TextObject).Point
+            Dim hit As MpgCommon.PointLL = TextObjectOf(form, "Hit").Point
             Assert.Equal(hit.X, form.altalioMap.MapCenter.X)
             Assert.Equal(hit.Y, form.altalioMap.MapCenter.Y)
             Dim jgd As MpgCommon.PointLL = MpgTransform.Tky2Jgd.GetInstance("latest").ToJgd(hit)
@@ -95,7 +95,7 @@ Public Class MapTests
         Dim form As frmAltalio = OpenMain()
         Try
             Mouse(form, "Down", 100, 80)
-            Assert.Equal(New Point(100, 80), form.altalioMap.Convert({DirectCast(Objects(form, "Hit").Single(), MpgCustom.TextObject).Point})(0))
+            Assert.Equal(New Point(100, 80), form.altalioMap.Convert({TextObjectOf(form, "Hit").Point})(0))
             Cursor.Position = form.altalioMap.PointToScreen(New Point(100, 80))
             Mouse(form, "Move", 100, 80, MouseButtons.None)
             Assert.Equal("緯度：" & form.txtGoogleMapLat.Text & "度", form.statusLat.Text)
@@ -160,14 +160,14 @@ Public Class MapTests
             Mouse(form, "Down", 100, 100)
             Assert.Single(Objects(form, "StartPoint"))
             Mouse(form, "Down", 300, 100)
-            Dim label As String = DirectCast(Objects(form, "EndPoint").Single(), MpgCustom.TextObject).Title
+            Dim label As String = TextObjectOf(form, "EndPoint").Title
             Assert.Equal("距離：1.3km 徒歩でおよそ16分", label)
 
             form.tsbUndo.PerformClick()
             Assert.Empty(Objects(form, "EndPoint"))
             Assert.True(form.tsbRedo.Enabled)
             form.tsbRedo.PerformClick()
-            Assert.Equal(label, DirectCast(Objects(form, "EndPoint").Single(), MpgCustom.TextObject).Title)
+            Assert.Equal(label, TextObjectOf(form, "EndPoint").Title)
 
             form.tsbMeasureClear.PerformClick()
             Assert.Empty(Objects(form, "PolyLine"))
@@ -185,7 +185,7 @@ Public Class MapTests
         Try
             Mouse(form, "Down", 200, 200)
             form.tsbBookMark.PerformClick()
-            Dim pin As MpgCustom.TextObject = DirectCast(Objects(form, "PinPoint").Single(), MpgCustom.TextObject)
+            Dim pin As MpgCustom.TextObject = TextObjectOf(form, "PinPoint")
             Assert.Equal(New Point(193, 195), form.altalioMap.Convert({pin.Point})(0))
             Assert.Empty(Objects(form, "Hit"))
 
@@ -195,7 +195,7 @@ Public Class MapTests
 
             Mouse(form, "Down", 300, 300)
             CallPrivate(form.altalioMap, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 300, 300, 0))
-            pin = DirectCast(Objects(form, "PinPoint").Single(), MpgCustom.TextObject)
+            pin = TextObjectOf(form, "PinPoint")
             Assert.Equal(New Point(293, 295), form.altalioMap.Convert({pin.Point})(0))
         Finally
             form.Close()
@@ -207,14 +207,14 @@ Public Class MapTests
         Dim form As frmAltalio = OpenMain()
         Try
             form.tscShowString.SelectedIndex = 1
-            Assert.Equal("物件コード：A-1001", PinTitle(form))
+            Assert.Equal("物件コード：A-1001", TextObjectOf(form, "PinPoint").Title)
             form.tscShowString.SelectedIndex = 3
-            Assert.Equal("東京都千代田区丸の内一丁目9-1", PinTitle(form))
+            Assert.Equal("東京都千代田区丸の内一丁目9-1", TextObjectOf(form, "PinPoint").Title)
             form.tscShowString.SelectedIndex = 5
             Assert.True(form.tsbChangeShowText.Enabled)
             form.tstShowString.Text = "案内所"
             form.tsbChangeShowText.PerformClick()
-            Assert.Equal("案内所", PinTitle(form))
+            Assert.Equal("案内所", TextObjectOf(form, "PinPoint").Title)
             Assert.Equal(5, form.tscShowString.SelectedIndex)
             Assert.Equal("案内所", GetPrivate(form, "_freeword"))
         Finally
@@ -222,15 +222,11 @@ Public Class MapTests
         End Try
     End Sub
 
-    Private Shared Function PinTitle(ByVal form As frmAltalio) As String
-        Return DirectCast(Objects(form, "PinPoint").Single(), MpgCustom.TextObject).Title
-    End Function
-
     <Fact>
     Public Sub IconAndAlignmentMenusAndDropDownsStayInStep()
         Dim form As frmAltalio = OpenMain()
         Try
-            Dim pin As MpgCustom.TextObject = DirectCast(Objects(form, "PinPoint").Single(), MpgCustom.TextObject)
+            Dim pin As MpgCustom.TextObject = TextObjectOf(form, "PinPoint")
             Assert.NotNull(pin.Icon)
             form.dropBookmarkIcon.PerformClick()
             Assert.False(form.tsmiBookmarkIcon.Checked)

@@ -31,7 +31,7 @@ Public Class PointTests
 
             Mouse(form, "Move", 100, 100)
             form.btnMoveGoogleMap.PerformClick()
-            Assert.Same(DirectCast(Objects(form, "Hit").Single(), MpgCustom.TextObject).Point, form.altalioMap.MapCenter)
+            Assert.Same(TextObjectOf(form, "Hit").Point, form.altalioMap.MapCenter)
 
             Answer(Sub() form.btnPrivateGoogleMap.PerformClick(), DialogResult.Cancel)
             Assert.Equal(1L, Query("SELECT COUNT(*)" & StockRow))
@@ -98,7 +98,7 @@ Public Class PointTests
             Assert.True(form.altalioMap.CenterMarker)
             Assert.True(form.SplitContainer2.Panel2Collapsed)
             Assert.Equal(5, form.tscShowString.SelectedIndex)
-            Assert.Equal("案内所", DirectCast(Objects(form, "PinPoint").Single(), MpgCustom.TextObject).Title)
+            Assert.Equal("案内所", TextObjectOf(form, "PinPoint").Title)
             Assert.True(form.tsmiBookmarkTextAlignRight.Checked AndAlso form.dropBookmarkTextAlignRight.Checked)
             Assert.False(form.dropGoogleMapIcon.Checked)
             Assert.Equal("登録地点", form.txtGoogelMapText.Text)

@@ -46,7 +46,7 @@ Public Class RulesTests
         Dim args As String() = {"/sn:1001", "/na:丸の内ビル", "/a1:東京都千代田区丸の内一丁目", "/a2:9-1", "/un:demo"}
         Dim form As frmAltalio = OpenMain(folder, args)
         form.tscShowString.SelectedIndex = 1
-        Assert.Equal("東京都千代田区丸の内一丁目", DirectCast(Objects(form, "PinPoint").Single(), MpgCustom.TextObject).Title)
+        Assert.Equal("東京都千代田区丸の内一丁目", TextObjectOf(form, "PinPoint").Title)
         form.Close()
         Dim saved As New DataSet
         saved.ReadXml(Path.Combine(folder, "system", "demoMapConfig.xml"))
