@@ -69,9 +69,9 @@ Public Class WindowPosition
 
                     Select Case f.WindowState
                         Case FormWindowState.Normal
-                            dsWindow.Tables(f.Name).Rows(0)("WindowState") = FormWindowState.Normal
+                            dsWindow.Tables(f.Name).Rows(0)("WindowState") = CInt(FormWindowState.Normal)
                         Case FormWindowState.Maximized
-                            dsWindow.Tables(f.Name).Rows(0)("WindowState") = FormWindowState.Maximized
+                            dsWindow.Tables(f.Name).Rows(0)("WindowState") = CInt(FormWindowState.Maximized)
                     End Select
 
                 Else

@@ -107,6 +107,12 @@ Public Class PointTests
         Finally
             form.Close()
         End Try
+        form = OpenMain(folder)
+        Try
+            Assert.Equal(1100, form.Width)
+        Finally
+            form.Close()
+        End Try
     End Sub
 
     <Fact>
