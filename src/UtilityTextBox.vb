@@ -1,6 +1,6 @@
 ''' <summary>
-''' TextBox that limits what can be typed (AvailableType) and applies a number format to its text
-''' when it is left (LeaveFormat).
+''' TextBox that limits what can be typed (AvailableType). LeaveFormat is kept as the designer sets
+''' it, but leaving the box never changes its text, so a point keeps all its digits.
 ''' </summary>
 Public Class UtilityTextBox
     Inherits TextBox
@@ -28,13 +28,6 @@ Public Class UtilityTextBox
             End Select
         End If
         MyBase.OnKeyPress(e)
-    End Sub
-
-    Protected Overrides Sub OnLeave(ByVal e As EventArgs)
-        If Not String.IsNullOrEmpty(LeaveFormat) AndAlso IsNumeric(Me.Text) Then
-            Me.Text = CDbl(Me.Text).ToString(LeaveFormat)
-        End If
-        MyBase.OnLeave(e)
     End Sub
 
 End Class

@@ -116,7 +116,7 @@ Public Class RulesTests
     End Sub
 
     <Fact>
-    Public Sub BoxesTakeOnlyTheirCharactersAndFormatWhenLeft()
+    Public Sub BoxesTakeOnlyTheirCharactersAndKeepTheirDigitsWhenLeft()
         Dim press = Function(box As UtilityTextBox, c As Char)
                         Dim e As New KeyPressEventArgs(c)
                         CallPrivate(box, "OnKeyPress", e)
@@ -129,8 +129,9 @@ Public Class RulesTests
         Dim number As New UtilityTextBox With {.AvailableType = UtilityTextBox.EnumAvailableType.Number}
         Assert.Equal({True, False, False}, {press(number, "7"c), press(number, "."c), press(number, "７"c)})
         Assert.True(press(New UtilityTextBox, "あ"c))
+        value.Text = "35.68173417"
         CallPrivate(value, "OnLeave", EventArgs.Empty)
-        Assert.Equal("35.60", value.Text)
+        Assert.Equal("35.68173417", value.Text)
     End Sub
 
     <Fact>
