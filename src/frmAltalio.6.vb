@@ -23,7 +23,9 @@ Partial Public Class frmAltalio
         ' Passing a strip that is already visible hides it, toggling it; passing Nothing hides
         ' both optional strips.
         If toolstrip IsNot Nothing AndAlso toolstrip.Visible = True Then
-            toolstrip.Visible = False
+            ' Mono's ToolStripPanel keeps a row of a strip's height for it, hidden or not, so a
+            ' hidden optional strip gets no height and a shown one the height of the other bars.
+            toolstrip.Visible = False : toolstrip.Height = 0
             If Me.SplitContainer5.Panel2Collapsed = False Then
                 ' The splitter distance is the total height of the bars stacked above the map,
                 ' plus the message panel when it is open; any bar added to that area must be added
@@ -39,8 +41,8 @@ Partial Public Class frmAltalio
             ' The find-address and latitude/longitude strips are mutually exclusive, and their
             ' menu checks follow their visibility.
             Case toolstrip Is Me.toolstripFindAddress
-                toolstripLL.Visible = False : tsmiMovePoint.Checked = False
-                toolstripFindAddress.Visible = True : tsmiFindAddress.Checked = True
+                toolstripLL.Visible = False : tsmiMovePoint.Checked = False : toolstripLL.Height = 0
+                toolstripFindAddress.Visible = True : tsmiFindAddress.Checked = True : toolstripFindAddress.Height = toolstripShowText.Height
                 tstFindAddress.Focus()
                 If Me.SplitContainer5.Panel2Collapsed = False Then
                     Me.SplitContainer1.SplitterDistance = Me.MenuStrip1.Height + Me.toolstripControl.Height + Me.toolstripDraw.Height + Me.toolstripShowText.Height _
@@ -50,8 +52,8 @@ Partial Public Class frmAltalio
                                                           + Me.toolstripFindAddress.Height
                 End If
             Case toolstrip Is Me.toolstripLL
-                toolstripFindAddress.Visible = False : tsmiFindAddress.Checked = False
-                toolstripLL.Visible = True : tsmiMovePoint.Checked = True
+                toolstripFindAddress.Visible = False : tsmiFindAddress.Checked = False : toolstripFindAddress.Height = 0
+                toolstripLL.Visible = True : tsmiMovePoint.Checked = True : toolstripLL.Height = toolstripShowText.Height
                 If Me.SplitContainer5.Panel2Collapsed = False Then
                     Me.SplitContainer1.SplitterDistance = Me.MenuStrip1.Height + Me.toolstripControl.Height + Me.toolstripDraw.Height + Me.toolstripShowText.Height _
                                                           + Me.toolstripLL.Height + Me.SplitContainer5.Panel2.Height
@@ -60,8 +62,8 @@ Partial Public Class frmAltalio
                                                           + Me.toolstripLL.Height
                 End If
             Case Else
-                toolstripFindAddress.Visible = False
-                toolstripLL.Visible = False
+                toolstripFindAddress.Visible = False : toolstripFindAddress.Height = 0
+                toolstripLL.Visible = False : toolstripLL.Height = 0
                 If Me.SplitContainer5.Panel2Collapsed = False Then
                     Me.SplitContainer1.SplitterDistance = Me.MenuStrip1.Height + Me.toolstripControl.Height + Me.toolstripDraw.Height + Me.toolstripShowText.Height _
                                                           + Me.SplitContainer5.Panel2.Height
@@ -84,6 +86,10 @@ Partial Public Class frmAltalio
         _utxtY.Visible = result
         _utxtWidth.Visible = result
         _utxtHeight.Visible = result
+        ' Windows hides a box's item with the box; Mono keeps the item's room, so it is hidden too.
+        For Each item As ToolStripItem In toolstripDraw.Items
+            If TypeOf item Is ToolStripControlHost Then item.Available = result
+        Next
 
     End Sub
 
@@ -131,6 +137,9 @@ Partial Public Class frmAltalio
             toolstripDraw.Items(index).AutoSize = False
             toolstripDraw.Items(index).ImageAlign = ContentAlignment.MiddleCenter
             toolstripDraw.Items(index).Width = 40
+            ' Mono sizes a hosted box by its text, not by the Width of an item without AutoSize, so
+            ' the box gets that width as its minimum.
+            utxt.MinimumSize = New Size(40, 0)
         ElseIf utxt.Equals(_utxtLat) OrElse utxt.Equals(_utxtLon) Then
             Dim index As Integer = toolstripLL.Items.IndexOf(tsl) + 1
             'UtilityTextBoxの設定
@@ -141,7 +150,8 @@ Partial Public Class frmAltalio
             toolstripLL.Items(index).AutoSize = False
             toolstripLL.Items(index).ImageAlign = ContentAlignment.MiddleCenter
             toolstripLL.Items(index).Width = 120
-            toolstripDraw.Items(index).Height = 37
+            toolstripLL.Items(index).Height = 37
+            utxt.MinimumSize = New Size(120, 0)
             toolstripLL.Items(index).Padding = New System.Windows.Forms.Padding(5, 0, 5, 0)
         ElseIf utxt.Equals(_utxtScale) Then
             Dim index As Integer = toolstripControl.Items.IndexOf(tsl) + 1

@@ -60,6 +60,11 @@ Partial Public Class frmAltalio
         'IME制御で、ひらがな＆全角モードに自動で切り替わるように制御する
         Me.tstShowString.TextBox.ImeMode = Windows.Forms.ImeMode.Hiragana
         Me.tstFindAddress.TextBox.ImeMode = Windows.Forms.ImeMode.Hiragana
+        ' Mono sizes these boxes by their text: their designer widths are kept as minimums.
+        Me.tstShowString.TextBox.MinimumSize = New Size(Me.tstShowString.Width, 0)
+        Me.tstFindAddress.TextBox.MinimumSize = New Size(Me.tstFindAddress.Width, 0)
+        ' Mono draws a drop-down row only when a whole line fits it, and sizes rows by Latin text.
+        Me.tscShowString.ComboBox.ItemHeight = TextRenderer.MeasureText("物件番号", Me.tscShowString.Font).Height
 
         '地図設定
         ThreadControl.WriteMessage("地図パラメータを取得中")

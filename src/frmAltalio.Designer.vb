@@ -239,8 +239,8 @@ Partial Public Class frmAltalio
         Me.ToolStripPanel1.Controls.Add(Me.MenuStrip1)
         Me.ToolStripPanel1.Controls.Add(Me.toolstripControl)
         Me.ToolStripPanel1.Controls.Add(Me.toolstripDraw)
-        Me.ToolStripPanel1.Controls.Add(Me.toolstripLL)
         Me.ToolStripPanel1.Controls.Add(Me.toolstripShowText)
+        Me.ToolStripPanel1.Controls.Add(Me.toolstripLL)
         Me.ToolStripPanel1.Controls.Add(Me.toolstripFindAddress)
         Me.ToolStripPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ToolStripPanel1.Location = New System.Drawing.Point(0, 0)

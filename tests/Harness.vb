@@ -99,6 +99,17 @@ Friend Module Harness
         Return message
     End Function
 
+    ''' <summary>
+    ''' Asserts that a box on a tool bar can be used: shown, at least width pixels wide and inside
+    ''' the top area above the map.
+    ''' </summary>
+    Public Sub AssertInView(ByVal form As frmAltalio, ByVal box As Control, ByVal width As Integer)
+        Dim top As SplitterPanel = form.SplitContainer5.Panel1
+        Assert.True(box.Visible)
+        Assert.InRange(box.Width, width, Integer.MaxValue)
+        Assert.True(top.RectangleToScreen(top.ClientRectangle).Contains(box.RectangleToScreen(box.ClientRectangle)), box.Name & " lies outside the top area")
+    End Sub
+
     Public Function Box(ByVal form As frmAltalio, ByVal name As String) As UtilityTextBox
         Return DirectCast(GetPrivate(form, name), UtilityTextBox)
     End Function

@@ -49,7 +49,7 @@ Public Class MapTests
         Dim form As frmAltalio = OpenMain()
         Try
             form.tsmiFindAddress.PerformClick()
-            Assert.True(form.toolstripFindAddress.Visible)
+            AssertInView(form, form.tstFindAddress.TextBox, 450)
             form.tstFindAddress.Text = "東京都千代田区丸の内"
             CallPrivate(form, "tstFindAddress_KeyDown", form.tstFindAddress, New KeyEventArgs(Keys.Enter))
             Pump(Function() form.tsbFindAddress.Enabled)
@@ -74,6 +74,8 @@ Public Class MapTests
         Dim form As frmAltalio = OpenMain()
         Try
             form.tsmiMovePoint.PerformClick()
+            AssertInView(form, Box(form, "_utxtLat"), 120)
+            AssertInView(form, Box(form, "_utxtLon"), 120)
             Box(form, "_utxtLat").Text = "35.689592"
             Box(form, "_utxtLon").Text = "139.691717"
             form.tsbMoveLL.PerformClick()
@@ -124,6 +126,9 @@ Public Class MapTests
             Mouse(form, "Move", 200, 150)
             Mouse(form, "Up", 200, 150)
             Assert.Equal({"100", "100", "100", "50"}, {Box(form, "_utxtX").Text, Box(form, "_utxtY").Text, Box(form, "_utxtWidth").Text, Box(form, "_utxtHeight").Text})
+            For Each name As String In {"_utxtX", "_utxtY", "_utxtWidth", "_utxtHeight"}
+                AssertInView(form, Box(form, name), 40)
+            Next
 
             Mouse(form, "Move", 150, 120, MouseButtons.None)
             Mouse(form, "Down", 150, 120)
@@ -206,12 +211,15 @@ Public Class MapTests
     Public Sub ShowStringChoosesThePinLabelAndTheFreeWord()
         Dim form As frmAltalio = OpenMain()
         Try
+            AssertInView(form, form.tscShowString.ComboBox, 120)
+            Assert.InRange(form.tscShowString.ComboBox.ItemHeight, TextRenderer.MeasureText("物件コード", form.tscShowString.Font).Height, 100)
             form.tscShowString.SelectedIndex = 1
             Assert.Equal("物件コード：A-1001", TextObjectOf(form, "PinPoint").Title)
             form.tscShowString.SelectedIndex = 3
             Assert.Equal("東京都千代田区丸の内一丁目9-1", TextObjectOf(form, "PinPoint").Title)
             form.tscShowString.SelectedIndex = 5
             Assert.True(form.tsbChangeShowText.Enabled)
+            AssertInView(form, form.tstShowString.TextBox, 350)
             form.tstShowString.Text = "案内所"
             form.tsbChangeShowText.PerformClick()
             Assert.Equal("案内所", TextObjectOf(form, "PinPoint").Title)
