@@ -20,8 +20,15 @@ Public Class MapTests
 
     <Fact>
     Public Sub SeveralMatchesAreListedAndAChoiceRecentres()
-        Dim form As frmAltalio = OpenMain()
+        Dim listed As String() = Nothing
+        Dim form As frmAltalio = Nothing
+        Answer(Sub() form = OpenMain(args:={"/sn:1001", "/a1:府中市", "/a2:1", "/un:demo"}),
+               handle:=Sub(f)
+                           If TypeOf f Is frmAddressList Then listed = DirectCast(f, frmAddressList).listAddress.Items.Cast(Of String)().ToArray()
+                           f.Close()
+                       End Sub)
         Try
+            Assert.Equal({"東京都府中市", "広島県府中市"}, listed)
             form.tstFindAddress.Text = "府中市"
             Answer(Sub()
                        form.tsbFindAddress.PerformClick()

@@ -91,22 +91,22 @@ Namespace Mamt
 
         ''' <summary>
         ''' How many leading parts of the row (1 Ken to 6 Koban) the key holds in order from its
-        ''' start, when they use the key up; otherwise 0. The prefecture may be left out, a '-' may
-        ''' stand before Koban, and an empty part is passed over.
+        ''' start, the deepest matched part counting even when text is left over; 0 when none. The
+        ''' prefecture may be left out, a '-' may stand before Koban, and an empty part is passed over.
         ''' </summary>
         Private Shared Function Depth(ByVal parts As String(), ByVal key As String) As Integer
-            Dim pos As Integer = 0
+            Dim pos As Integer = 0, matched As Integer = 0
             For i As Integer = 0 To 5
                 If parts(i) = "" Then Continue For
                 If i = 5 AndAlso key.Substring(pos).StartsWith("-") Then pos += 1
                 If Not key.Substring(pos).StartsWith(parts(i), StringComparison.Ordinal) Then
                     If i = 0 Then Continue For
-                    Return 0
+                    Return matched
                 End If
                 pos += parts(i).Length
-                If pos = key.Length Then Return i + 1
+                matched = i + 1
             Next
-            Return 0
+            Return matched
         End Function
 
         ''' <summary>
