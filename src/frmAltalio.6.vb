@@ -388,9 +388,9 @@ Partial Public Class frmAltalio
         If Not data Is Nothing Then
             'デリゲートを経由してUIスレッドを操作する
             Dim de As DeAddress = New DeAddress(AddressOf GetAddressInfo)
-            ' Invoke blocks until GetAddressInfo returns, including any modal address list it
-            ' shows.
-            Me.Invoke(de, New Object() {data})
+            ' Posted, not Invoked: while the form is still loading, Mono's InvokeRequired is False
+            ' and Invoke would run GetAddressInfo, and its modal address list, on this thread.
+            Me.BeginInvoke(de, New Object() {data})
         End If
 
     End Sub

@@ -21,14 +21,17 @@ Public Class MapTests
     <Fact>
     Public Sub SeveralMatchesAreListedAndAChoiceRecentres()
         Dim listed As String() = Nothing
+        Dim onUiThread As Boolean
         Dim form As frmAltalio = Nothing
         Answer(Sub() form = OpenMain(args:={"/sn:1001", "/a1:府中市", "/a2:1", "/un:demo"}),
                handle:=Sub(f)
                            If TypeOf f Is frmAddressList Then listed = DirectCast(f, frmAddressList).listAddress.Items.Cast(Of String)().ToArray()
+                           onUiThread = Not f.InvokeRequired
                            f.Close()
                        End Sub)
         Try
             Assert.Equal({"東京都府中市", "広島県府中市"}, listed)
+            Assert.True(onUiThread)
             form.tstFindAddress.Text = "府中市"
             Answer(Sub()
                        form.tsbFindAddress.PerformClick()
