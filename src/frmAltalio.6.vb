@@ -139,7 +139,7 @@ Partial Public Class frmAltalio
             toolstripDraw.Items(index).Width = 40
             ' Mono sizes a hosted box by its text, not by the Width of an item without AutoSize, so
             ' the box gets that width as its minimum.
-            utxt.MinimumSize = New Size(40, 0)
+            utxt.MinimumSize = New Size(toolstripDraw.Items(index).Width, 0)
         ElseIf utxt.Equals(_utxtLat) OrElse utxt.Equals(_utxtLon) Then
             Dim index As Integer = toolstripLL.Items.IndexOf(tsl) + 1
             'UtilityTextBoxの設定
@@ -151,7 +151,7 @@ Partial Public Class frmAltalio
             toolstripLL.Items(index).ImageAlign = ContentAlignment.MiddleCenter
             toolstripLL.Items(index).Width = 120
             toolstripLL.Items(index).Height = 37
-            utxt.MinimumSize = New Size(120, 0)
+            utxt.MinimumSize = New Size(toolstripLL.Items(index).Width, 0)
             toolstripLL.Items(index).Padding = New System.Windows.Forms.Padding(5, 0, 5, 0)
         ElseIf utxt.Equals(_utxtScale) Then
             Dim index As Integer = toolstripControl.Items.IndexOf(tsl) + 1
