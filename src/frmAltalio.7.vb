@@ -63,8 +63,11 @@ Partial Public Class frmAltalio
         ' Mono sizes these boxes by their text: their designer widths are kept as minimums.
         Me.tstShowString.TextBox.MinimumSize = New Size(Me.tstShowString.Width, 0)
         Me.tstFindAddress.TextBox.MinimumSize = New Size(Me.tstFindAddress.Width, 0)
-        ' Mono draws a drop-down row only when a whole line fits it, and sizes rows by Latin text.
-        Me.tscShowString.ComboBox.ItemHeight = TextRenderer.MeasureText("物件番号", Me.tscShowString.Font).Height
+        ' Mono draws a drop-down row only when a whole line fits it, and sizes rows by Latin text:
+        ' the rows are made as high as the tallest of the list's texts.
+        For Each row As DataRow In CreateShowStringDt().Rows
+            Me.tscShowString.ComboBox.ItemHeight = Math.Max(Me.tscShowString.ComboBox.ItemHeight, TextRenderer.MeasureText(CStr(row("Text")), Me.tscShowString.Font).Height)
+        Next
 
         '地図設定
         ThreadControl.WriteMessage("地図パラメータを取得中")

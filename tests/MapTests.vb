@@ -222,7 +222,9 @@ Public Class MapTests
         Dim form As frmAltalio = OpenMain()
         Try
             AssertInView(form, form.tscShowString.ComboBox, 120)
-            Assert.InRange(form.tscShowString.ComboBox.ItemHeight, TextRenderer.MeasureText("物件コード", form.tscShowString.Font).Height, 100)
+            For Each item As Object In form.tscShowString.ComboBox.Items
+                Assert.InRange(TextRenderer.MeasureText(form.tscShowString.ComboBox.GetItemText(item), form.tscShowString.Font).Height, 1, form.tscShowString.ComboBox.ItemHeight)
+            Next
             form.tscShowString.SelectedIndex = 1
             Assert.Equal("物件コード：A-1001", TextObjectOf(form, "PinPoint").Title)
             form.tscShowString.SelectedIndex = 3
