@@ -16,7 +16,7 @@ Public Class DBLatLon
     End Sub
 
     ''' <summary>
-    ''' ConnClose does not look at _isNewConn, so a connection passed to New is closed here as well.
+    ''' A connection passed to New, and the caller's transaction on it, are left open for the caller.
     ''' </summary>
     Public Sub DBClose()
         MyBase.AllClose()
@@ -139,8 +139,7 @@ Public Class DBLatLon
     End Function
 
     ''' <summary>
-    ''' True means a row exists for the listing. The selected column's value is never read. An error
-    ''' gives False, the same as no row.
+    ''' True means the listing's row has GoogleMap公開 on. No row, a null flag or an error gives False.
     ''' </summary>
     Public Function CheckStockPublicGoogleMap(ByVal stockNumber As Long) As Boolean
         Dim strSql As New System.Text.StringBuilder
@@ -153,7 +152,7 @@ Public Class DBLatLon
         Try
             ExecuteReader(strSql.ToString)
             If (Read()) Then
-                Return True
+                Return CBool(GetField("HIT"))
             End If
             Return False
         Catch ex As Exception

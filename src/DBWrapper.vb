@@ -10,9 +10,9 @@ Public MustInherit Class DBWrapper
 
     'IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
-        ' Nothing is released here. The connection, transaction and reader are freed only by
-        ' AllClose.
+        ' Releases the connection, transaction and reader through AllClose.
         If Not Me.disposedValue Then
+            If disposing Then AllClose()
         End If
         Me.disposedValue = True
     End Sub
@@ -101,6 +101,7 @@ Public MustInherit Class DBWrapper
             ' ロールバック
             If _oleDbTran IsNot Nothing Then
                 _oleDbTran.Rollback()
+                _oleDbTran = Nothing
             End If
         Catch ex As Exception
             Logger.LogWrite(ex.Message, Logger.MessageType.Err, ex)
@@ -118,6 +119,7 @@ Public MustInherit Class DBWrapper
             ' logged and rethrown.
             If _oleDbTran IsNot Nothing Then
                 _oleDbTran.Commit()
+                _oleDbTran = Nothing
             End If
         Catch ex As Exception
             Logger.LogWrite(ex.Message, Logger.MessageType.Err, ex)
@@ -419,9 +421,10 @@ Public MustInherit Class DBWrapper
         Dim dt As New DataTable
 
         Try
-            ' This command carries no transaction, so it must not be called while one is pending
-            ' on this connection.
             Using cmd As New OleDbCommand(sql, _conn)
+                If _oleDbTran IsNot Nothing Then
+                    cmd.Transaction = _oleDbTran
+                End If
                 Using da As New OleDbDataAdapter(cmd)
                     Try
                         da.Fill(dt)
@@ -449,6 +452,9 @@ Public MustInherit Class DBWrapper
     Protected Sub AdapterFill(ByVal sql As String, ByRef datatable As DataTable)
         Try
             Using cmd As New OleDbCommand(sql, _conn)
+                If _oleDbTran IsNot Nothing Then
+                    cmd.Transaction = _oleDbTran
+                End If
                 Using da As New OleDbDataAdapter(cmd)
                     Try
                         ' Rows are added to the given table, which is not cleared first.
@@ -531,9 +537,9 @@ Public MustInherit Class DBWrapper
     ''' <remarks></remarks>
     Protected Sub AllClose()
         Try
-            If (_oleDbTran IsNot Nothing) Then
+            If (_oleDbTran IsNot Nothing) AndAlso _isNewConn Then
                 ' Disposing a transaction that was neither committed nor rolled back rolls it
-                ' back.
+                ' back. One on a connection passed to New is left to the caller.
                 _oleDbTran.Dispose()
 
             End If
@@ -549,9 +555,9 @@ Public MustInherit Class DBWrapper
             _oleDbTran = Nothing
             _oleDbReader = Nothing
             _oleDbAdapter = Nothing
-            ' Runs last, after the transaction and reader are released. It closes the connection
-            ' whether it was opened here or passed in.
-            ConnClose()
+            ' Runs last, after the transaction and reader are released. A connection passed to New
+            ' stays open for the caller.
+            If _isNewConn Then ConnClose()
         Catch ex As Exception
             Logger.LogWrite(ex.Message, Logger.MessageType.Err, ex)
             Throw ex

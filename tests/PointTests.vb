@@ -131,11 +131,29 @@ Public Class PointTests
 
         Assert.False(mst.CheckStockPublicGoogleMap(1001))
         Assert.True(mst.AddStockLatLon(New MstLatLonInfo With {.StockNumber = 1001, .LocalInfoName = "", .Comment = ""}))
+        Assert.False(mst.CheckStockPublicGoogleMap(1001))
+        Query("UPDATE 緯度経度マスタ SET GoogleMap公開 = 1 WHERE 物件ID = 1001")
         Assert.True(mst.CheckStockPublicGoogleMap(1001))
         Assert.Equal(2, mst.GetLonLatMst().Rows.Count)
 
         Assert.True(mst.DeleteLatLon(id))
         Assert.Equal(1, mst.GetLonLatMst().Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ADatabaseObjectReadsAfterItsCommitAndLeavesACallersConnectionAndTransaction()
+        NewAppFolder()
+        Dim owner As New DBLatLon
+        Dim id As Long = owner.AddLatLon(New MstLatLonInfo With {.LocalInfoName = "本社", .Comment = ""})
+        Assert.Equal("本社", owner.GetLatLonInfo(id).LocalInfoName)
+        Dim conn As Object = GetPrivate(owner, "Conn")
+        Dim tran As Object = conn.BeginTransaction()
+        Dim joined As New DBLatLon(conn, tran)
+        Assert.Equal(1, joined.GetLatLonMst().Rows.Count)
+        joined.DBClose()
+        Assert.Equal(ConnectionState.Open, conn.State)
+        tran.Commit()
+        owner.DBClose()
     End Sub
 
     <Fact>
