@@ -316,7 +316,7 @@ Partial Public Class frmAltalio
             ' bytes, a half of 4 and no remainder, so 24 pixels; a pin then adds 30 for 54. An
             ' empty or Nothing title gives 0.
             strCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(title)
-            strHalf = CInt(strCount / 2)
+            strHalf = strCount \ 2
             strMod = strCount Mod 2
             lenOffset = CInt((strHalf * 6) + (strMod * 3))
         End If

@@ -328,8 +328,8 @@ Partial Public Class frmAltalio
                 ' cursor.
                 Me.Cursor = Cursors.SizeAll
             End If
-            Return zone
         End If
+        Return zone
 
     End Function
 
@@ -564,7 +564,7 @@ Partial Public Class frmAltalio
             End If
         Next
 
-        Dim uvalidCount As Integer = _polylinePointList.Where(Function(pl) pl.Status = PolyLineInfo.PointStatus.Valid).Count
+        Dim uvalidCount As Integer = _polylinePointList.Where(Function(pl) pl.Status = PolyLineInfo.PointStatus.Invalid).Count
 
         If uvalidCount = 0 Then
             Me.tsbRedo.Enabled = False
@@ -603,7 +603,7 @@ Partial Public Class frmAltalio
     ''' </summary>
     Private Sub AddMapImage()
 
-        Dim img As Bitmap
+        Dim img As Bitmap = Nothing
         Dim g As Graphics = Nothing
         Dim x2, y2 As Integer
         Dim pixelPoint As Point()
@@ -656,18 +656,22 @@ Partial Public Class frmAltalio
 
         End If
 
+        If g IsNot Nothing Then g.Dispose() : img.Dispose()
         img = New Bitmap(x2, y2)
         g = Graphics.FromImage(img)
 
-        Me.altalioMap.MapPrint(g, New Rectangle(0, 0, x2, y2), New PointF(1, 1))
-        ' Saved through a FileStream: under Mono only managed file access maps the backslashes.
-        Using fsImage As New System.IO.FileStream(Utils.AddBackslashEndsWith(SystemProperty.MapImageDir, "\") & CommandLineControl.cmbInfo.StockNumber & "p9.jpg", System.IO.FileMode.Create)
-            img.Save(fsImage, Imaging.ImageFormat.Jpeg)
-        End Using
-        g.Dispose()
-        g = Nothing
-        img.Dispose()
-        img = Nothing
+        Try
+            Me.altalioMap.MapPrint(g, New Rectangle(0, 0, x2, y2), New PointF(1, 1))
+            ' Saved through a FileStream: under Mono only managed file access maps the backslashes.
+            Using fsImage As New System.IO.FileStream(Utils.AddBackslashEndsWith(SystemProperty.MapImageDir, "\") & CommandLineControl.cmbInfo.StockNumber & "p9.jpg", System.IO.FileMode.Create)
+                img.Save(fsImage, Imaging.ImageFormat.Jpeg)
+            End Using
+        Finally
+            g.Dispose()
+            g = Nothing
+            img.Dispose()
+            img = Nothing
+        End Try
 
         Me.Close()
 

@@ -262,7 +262,8 @@ Partial Public Class frmAltalio
 
         If address <> String.Empty Then
 
-            ' The button is enabled again only in the Finally of GetAddressInfo.
+            ' The button is enabled again when the search ends: in the Finally of GetAddressInfo, or
+            ' below and in AddressAnalySearch_End when there is no engine or no result.
             Me.tsbFindAddress.Enabled = False
 
             Dim def As New ParamAnaly
@@ -270,6 +271,7 @@ Partial Public Class frmAltalio
             Dim mamtInstance As Mamt.MamtBase = MamtFactory.GetInstance(altalioMap.MapPath)
             If mamtInstance Is Nothing Then
                 MessageBox.Show("住所検索に失敗しました。", "検索失敗", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+                Me.tsbFindAddress.Enabled = True
                 Return
             End If
 
@@ -391,6 +393,8 @@ Partial Public Class frmAltalio
             ' Posted, not Invoked: while the form is still loading, Mono's InvokeRequired is False
             ' and Invoke would run GetAddressInfo, and its modal address list, on this thread.
             Me.BeginInvoke(de, New Object() {data})
+        Else
+            Me.BeginInvoke(New MethodInvoker(Sub() Me.tsbFindAddress.Enabled = True))
         End If
 
     End Sub

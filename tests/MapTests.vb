@@ -74,6 +74,9 @@ Public Class MapTests
                                                           form.tsbFindAddress.PerformClick()
                                                           Pump(Function() form.tsbFindAddress.Enabled)
                                                       End Sub))
+            form.altalioMap.MapPath = "none"
+            Assert.Equal("住所検索に失敗しました。", Answer(Sub() form.tsbFindAddress.PerformClick()))
+            Assert.True(form.tsbFindAddress.Enabled)
         Finally
             form.Close()
         End Try

@@ -63,8 +63,9 @@ Public Class RulesTests
     Public Sub RectangleZonesAreTheEdgeBandsAndCorners()
         Dim form As frmAltalio = OpenMain()
         Try
-            SetArea(form, "100", "100", "100", "50")
             Dim zone = Function(x As Integer, y As Integer) CLng(CallPrivate(form, "GetTransformZone", CLng(x), CLng(y)))
+            Assert.Equal(-1L, zone(101, 101))
+            SetArea(form, "100", "100", "100", "50")
             Assert.Equal({0L, 1L, 2L, 3L, 4L, 5L, 6L, 7L, -1L, -1L},
                          {zone(101, 101), zone(150, 102), zone(198, 101), zone(101, 125), zone(198, 125), zone(102, 148), zone(150, 148), zone(200, 150), zone(150, 125), zone(300, 300)})
             Assert.Equal(Cursors.SizeAll, form.Cursor)
@@ -186,7 +187,7 @@ Public Class RulesTests
     Public Sub ConverterRoundsAwayFromZeroOnBothSidesAndWritesUnits()
         Assert.Equal({1.3, -1.3, 1.2, -1.2, 1.3, -1.3}, {Converter.ToRound(1.25, 1), Converter.ToRound(-1.25, 1), Converter.ToRoundDown(1.29, 1), Converter.ToRoundDown(-1.29, 1), Converter.ToRoundUp(1.21, 1), Converter.ToRoundUp(-1.21, 1)})
         Assert.Equal({"1.5 KB", "1,023 ﾊﾞｲﾄ", "2 MB"}, {Converter.ToUnitByte(1536), Converter.ToUnitByte(1023), Converter.ToUnitByte(2097152)})
-        Assert.Equal({"1.5km", "999m"}, {Converter.ToUnitDistance(1500), Converter.ToUnitDistance(999)})
+        Assert.Equal({"1.5km", "999m", "0m"}, {Converter.ToUnitDistance(1500), Converter.ToUnitDistance(999), Converter.ToUnitDistance(0)})
         Assert.Equal({"30 秒", "1 分 30 秒", "60 分", "1 時間 1 分", "2 時間"}, {Converter.ToUnitTime(30000), Converter.ToUnitTime(90000), Converter.ToUnitTime(3600000), Converter.ToUnitTime(3660000), Converter.ToUnitTime(7200000)})
         Dim rgb As New Converter.RgbColor(Color.FromArgb(&HFF336699))
         Assert.Equal({51S, 102S, 153S}, {rgb.Red, rgb.Green, rgb.Blue})
