@@ -92,7 +92,7 @@ Public Class Converter
     ''' </summary>
     Public Shared Function ToUnitDistance(ByVal value As Decimal) As String
         If (ToRoundDown(CType(value / 1000, Double), 0) > 0) Then Return CStr(CType((value / 1000).ToString("#,###.#") + "km", String))
-        Return CType(value.ToString("#,###.#") + "m", String)
+        Return CType(value.ToString("#,##0.#") + "m", String)
 
     End Function
 

@@ -10,8 +10,8 @@ Public Class DrawObject
     ''' </summary>
     Public Shared Function DrawImage(ByVal img As Image, ByVal w As Integer, ByVal h As Integer) As Image
         Dim bmp As New Bitmap(w, h)
-        Using g As Graphics = Graphics.FromImage(bmp)
-            g.FillRectangle(New SolidBrush(Color.Transparent), 0, 0, w, h)
+        Using g As Graphics = Graphics.FromImage(bmp), transparent As New SolidBrush(Color.Transparent)
+            g.FillRectangle(transparent, 0, 0, w, h)
             Dim wrate As Double = CDbl(w) / CDbl(img.Width)
             Dim hrate As Double = CDbl(h) / CDbl(img.Height)
             Dim rate As Double = Math.Min(wrate, hrate)

@@ -24,9 +24,8 @@ Public Class Logger
             Dim log As Logger = New Logger()
             'ログタイプがError、Warn、Fatalならファイルへも書き込む
             If mtype = MessageType.Err OrElse mtype = MessageType.Warn OrElse mtype = MessageType.Fatal Then
-                ' Err, Warn and Fatal read ex for its message and stack trace, so those calls must
-                ' pass the exception.
-                log.FileLogWrite(msg + vbNewLine + ex.Message + vbNewLine + ex.StackTrace, mtype.ToString())
+                ' Err, Warn and Fatal add ex's message and stack trace when an exception is passed.
+                log.FileLogWrite(If(ex Is Nothing, msg, msg + vbNewLine + ex.Message + vbNewLine + ex.StackTrace), mtype.ToString())
             ElseIf mtype = MessageType.Log Then
                 log.FileLogWrite(msg, mtype.ToString())
             End If

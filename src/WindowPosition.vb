@@ -23,6 +23,7 @@ Public Class WindowPosition
             dsWindow = New DataSet("WindowPosition")
 
         End If
+        Return True
 
     End Function
 

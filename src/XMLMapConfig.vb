@@ -150,13 +150,15 @@ Public Class XMLMapConfig
         Try
             If (dsMapConfig.Tables("Altalio").Columns.Contains(filedsName)) Then
                 dsMapConfig.Tables("Altalio").Rows.Item(0).Item(filedsName) = value
+                Return True
             Else
                 ' When the file at SystemProperty.MapConfigPath does not exist, this returns False
                 ' and neither the file nor the DataSet changes.
-                MakeNodeValue("Altalio", filedsName, value)
+                Return MakeNodeValue("Altalio", filedsName, value)
             End If
         Catch ex As System.Exception
             Logger.LogWrite(ex.Message, Logger.MessageType.Err, ex)
+            Return False
         End Try
     End Function
 
