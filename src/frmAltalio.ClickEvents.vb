@@ -434,15 +434,15 @@ Partial Public Class frmAltalio
                     ' come from the first corner, not the top-left one, while width and height are
                     ' absolute differences. For example, corners (120, 80) and (40, 200) give X
                     ' 120, Y 80, width 80 and height 120.
-                    If _rectLanLotList.Count > 1 Then
+                    If _rectLatLonList.Count > 1 Then
                         ' Finishing a press drops the stored grab offsets and sets the zone back
                         ' to -1, which MouseDown treats as "no resize zone".
                         _offsetsList.Clear()
                         _transformZone = -1
-                        Dim pointsBeforeLL() As Point = ConvertPixcel(New PointLL() {_rectLanLotList(0)})
+                        Dim pointsBeforeLL() As Point = ConvertPixcel(New PointLL() {_rectLatLonList(0)})
 
                         '高さと幅を求める
-                        Dim pointsAfterLL() As Point = ConvertPixcel(New PointLL() {_rectLanLotList(1)})
+                        Dim pointsAfterLL() As Point = ConvertPixcel(New PointLL() {_rectLatLonList(1)})
                         _utxtX.Text = pointsBeforeLL(0).X.ToString
                         _utxtY.Text = pointsBeforeLL(0).Y.ToString
                         _utxtWidth.Text = Math.Abs(pointsBeforeLL(0).X - pointsAfterLL(0).X)
@@ -470,10 +470,10 @@ Partial Public Class frmAltalio
                     ' -1 and resizes it otherwise, and a press outside starts a new one. With any
                     ' other corner count, a press changes nothing.
                     If RectState = RectangleState.None Then
-                        _rectLanLotList.Add(pointsLL(0))
-                    ElseIf _rectLanLotList.Count = 2 Then
-                        Dim pointsBeforeLL() As Point = ConvertPixcel(New PointLL() {_rectLanLotList(0)})
-                        Dim pointsAfterLL() As Point = ConvertPixcel(New PointLL() {_rectLanLotList(1)})
+                        _rectLatLonList.Add(pointsLL(0))
+                    ElseIf _rectLatLonList.Count = 2 Then
+                        Dim pointsBeforeLL() As Point = ConvertPixcel(New PointLL() {_rectLatLonList(0)})
+                        Dim pointsAfterLL() As Point = ConvertPixcel(New PointLL() {_rectLatLonList(1)})
                         Dim rect As Rectangle = DrawObject.DrawRectangle(pointsBeforeLL(0), pointsAfterLL(0))
                         If rect.Contains(e.Location) Then
                             _transformZone = GetTransformZone(e.Location.X, e.Location.Y)

@@ -141,9 +141,9 @@ Partial Public Class frmAltalio
     ''' Each of these is created with New at construction, so it starts empty and is never Nothing.
     ''' Callers can Add or iterate without a null check.
     ''' </summary>
-    Dim _mstLanLot As New MstLatLon
+    Dim _mstLatLon As New MstLatLon
     Dim _offsetsList As New List(Of Point)
-    Dim _rectLanLotList As New List(Of PointLL)
+    Dim _rectLatLonList As New List(Of PointLL)
     Dim _polylinePointList As New List(Of PolyLineInfo)
 
     ''' <summary>

@@ -179,21 +179,21 @@ Partial Public Class frmAltalio
 
         ' Turns the two corners, whichever way the drag went, into a top-left origin with a
         ' non-negative size: X values 10 and 4 give X 4 and Width 6. This needs at least two
-        ' points in _rectLanLotList.
-        If _rectLanLotList(1).X < _rectLanLotList(0).X Then
-            rectObj.Rect.X = _rectLanLotList(1).X
-            rectObj.Rect.Width = _rectLanLotList(0).X - _rectLanLotList(1).X
+        ' points in _rectLatLonList.
+        If _rectLatLonList(1).X < _rectLatLonList(0).X Then
+            rectObj.Rect.X = _rectLatLonList(1).X
+            rectObj.Rect.Width = _rectLatLonList(0).X - _rectLatLonList(1).X
         Else
-            rectObj.Rect.X = _rectLanLotList(0).X
-            rectObj.Rect.Width = _rectLanLotList(1).X - _rectLanLotList(0).X
+            rectObj.Rect.X = _rectLatLonList(0).X
+            rectObj.Rect.Width = _rectLatLonList(1).X - _rectLatLonList(0).X
         End If
 
-        If _rectLanLotList(1).Y < _rectLanLotList(0).Y Then
-            rectObj.Rect.Y = _rectLanLotList(1).Y
-            rectObj.Rect.Height = _rectLanLotList(0).Y - _rectLanLotList(1).Y
+        If _rectLatLonList(1).Y < _rectLatLonList(0).Y Then
+            rectObj.Rect.Y = _rectLatLonList(1).Y
+            rectObj.Rect.Height = _rectLatLonList(0).Y - _rectLatLonList(1).Y
         Else
-            rectObj.Rect.Y = _rectLanLotList(0).Y
-            rectObj.Rect.Height = _rectLanLotList(1).Y - _rectLanLotList(0).Y
+            rectObj.Rect.Y = _rectLatLonList(0).Y
+            rectObj.Rect.Height = _rectLatLonList(1).Y - _rectLatLonList(0).Y
         End If
 
         AddCustomObject(rectObj)
@@ -222,13 +222,13 @@ Partial Public Class frmAltalio
             Dim x2 As Integer = x + rectWidth
             Dim y2 As Integer = y + rectHeight
 
-            Dim startLatLot As PointLL() = ConvertLatLon(New Point() {New Point(x, y)})
-            Dim endLatLot As PointLL() = ConvertLatLon(New Point() {New Point(x2, y2)})
+            Dim startLatLon As PointLL() = ConvertLatLon(New Point() {New Point(x, y)})
+            Dim endLatLon As PointLL() = ConvertLatLon(New Point() {New Point(x2, y2)})
 
-            _rectLanLotList.Clear()
+            _rectLatLonList.Clear()
 
-            _rectLanLotList.Add(startLatLot(0))
-            _rectLanLotList.Add(endLatLot(0))
+            _rectLatLonList.Add(startLatLon(0))
+            _rectLatLonList.Add(endLatLon(0))
 
             CreateRectangleObject()
 
@@ -251,9 +251,9 @@ Partial Public Class frmAltalio
     Private Function GetTransformZone(ByVal x As Long, ByVal y As Long) As Long
 
         Dim zone As Long = -1
-        If _rectLanLotList.Count >= 2 Then
-            Dim pixelPoint As Point() = Me.ConvertPixcel(New PointLL() {_rectLanLotList(0)})
-            Dim pixelPoint2 As Point() = Me.ConvertPixcel(New PointLL() {_rectLanLotList(1)})
+        If _rectLatLonList.Count >= 2 Then
+            Dim pixelPoint As Point() = Me.ConvertPixcel(New PointLL() {_rectLatLonList(0)})
+            Dim pixelPoint2 As Point() = Me.ConvertPixcel(New PointLL() {_rectLatLonList(1)})
             Dim x1 As Long
             Dim x2 As Long
             Dim y1 As Long
@@ -354,7 +354,7 @@ Partial Public Class frmAltalio
         _utxtWidth.Text = String.Empty
         _utxtHeight.Text = String.Empty
 
-        _rectLanLotList.Clear()
+        _rectLatLonList.Clear()
 
         Me.altalioMap.SetCustomData(_customList, False)
 
@@ -609,9 +609,9 @@ Partial Public Class frmAltalio
         Dim pixelPoint As Point()
         Dim pixelPoint2 As Point()
 
-        If _rectLanLotList.Count = 2 Then
-            pixelPoint = Me.ConvertPixcel(New PointLL() {_rectLanLotList(0)})
-            pixelPoint2 = Me.ConvertPixcel(New PointLL() {_rectLanLotList(1)})
+        If _rectLatLonList.Count = 2 Then
+            pixelPoint = Me.ConvertPixcel(New PointLL() {_rectLatLonList(0)})
+            pixelPoint2 = Me.ConvertPixcel(New PointLL() {_rectLatLonList(1)})
             x2 = Math.Abs(pixelPoint(0).X - pixelPoint2(0).X)
             y2 = Math.Abs(pixelPoint(0).Y - pixelPoint2(0).Y)
 
@@ -644,11 +644,11 @@ Partial Public Class frmAltalio
 
         Me.altalioMap.SetCustomData(_customList)
 
-        If _rectLanLotList.Count = 2 Then
+        If _rectLatLonList.Count = 2 Then
 
             ' Centres the map on the midpoint of the two corners, so X values 100 and 200 give
             ' 150. CInt rounds halves to even.
-            Dim centerLatLon As PointLL() = New PointLL() {New PointLL(CInt((_rectLanLotList(0).X + _rectLanLotList(1).X) / 2), CInt((_rectLanLotList(0).Y + _rectLanLotList(1).Y) / 2))}
+            Dim centerLatLon As PointLL() = New PointLL() {New PointLL(CInt((_rectLatLonList(0).X + _rectLatLonList(1).X) / 2), CInt((_rectLatLonList(0).Y + _rectLatLonList(1).Y) / 2))}
             Me.altalioMap.MapCenter = centerLatLon(0)
             Me.altalioMap.RePaint()
             img = New Bitmap(x2, y2)

@@ -86,16 +86,16 @@ Partial Public Class frmAltalio
 
         Dim address As String
 
-        Dim mstLanLotInfo As MstLatLonInfo = _
-            Me._mstLanLot.GetStockLatLonInfo(CommandLineControl.cmbInfo.StockNumber)
+        Dim latLonInfo As MstLatLonInfo = _
+            Me._mstLatLon.GetStockLatLonInfo(CommandLineControl.cmbInfo.StockNumber)
         '緯度経度情報がある場合
-        If mstLanLotInfo.StockNumber <> 0 Then
+        If latLonInfo.StockNumber <> 0 Then
             ThreadControl.WriteMessage("緯度経度の登録情報を取得中")
 
             Me.IsPublicGoogleMap = True
-            Me.txtGoogleMapLat.Text = mstLanLotInfo.Latitude.ToString
-            Me.txtGoogleMapLon.Text = mstLanLotInfo.Longitude.ToString
-            Me.chkPublicMember.Checked = mstLanLotInfo.IsPublicMember
+            Me.txtGoogleMapLat.Text = latLonInfo.Latitude.ToString
+            Me.txtGoogleMapLon.Text = latLonInfo.Longitude.ToString
+            Me.chkPublicMember.Checked = latLonInfo.IsPublicMember
             Logger.LogWrite("緯度：" & Me.txtGoogleMapLat.Text & "経度：" & Me.txtGoogleMapLon.Text, Logger.MessageType.Debug)
 
             ' The point is built from the text just written, so the icon matches the displayed
@@ -268,10 +268,10 @@ Partial Public Class frmAltalio
         Try
             '公開中の場合
             If Me.IsPublicGoogleMap Then
-                Dim mstLanLotInfo As New MstLatLonInfo
-                mstLanLotInfo.StockNumber = CommandLineControl.cmbInfo.StockNumber
-                mstLanLotInfo.IsPublicMember = Me.chkPublicMember.Checked
-                Dim resultInfo As MstLatLonInfo = Me._mstLanLot.UpdatePublicMember(mstLanLotInfo)
+                Dim latLonInfo As New MstLatLonInfo
+                latLonInfo.StockNumber = CommandLineControl.cmbInfo.StockNumber
+                latLonInfo.IsPublicMember = Me.chkPublicMember.Checked
+                Dim resultInfo As MstLatLonInfo = Me._mstLatLon.UpdatePublicMember(latLonInfo)
                 ' The status comes from the record UpdatePublicMember returns, not from the check
                 ' box.
                 If resultInfo.IsPublicMember Then
@@ -301,19 +301,19 @@ Partial Public Class frmAltalio
     Private Sub btnPublicGoogleMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPublicGoogleMap.Click
         '緯度経度が取得できた場合
         If Me.CheckLatLon(Me.txtGoogleMapLat.Text, Me.txtGoogleMapLon.Text) Then
-            Dim mstLanLotInfo As New MstLatLonInfo
-            mstLanLotInfo.StockNumber = CommandLineControl.cmbInfo.StockNumber
-            mstLanLotInfo.Latitude = Me.txtGoogleMapLat.Text
-            mstLanLotInfo.Longitude = Me.txtGoogleMapLon.Text
-            mstLanLotInfo.IsGoogleMap = True
-            mstLanLotInfo.LocalInfoName = ""
-            mstLanLotInfo.Comment = ""
-            mstLanLotInfo.GroupID = 0
+            Dim latLonInfo As New MstLatLonInfo
+            latLonInfo.StockNumber = CommandLineControl.cmbInfo.StockNumber
+            latLonInfo.Latitude = Me.txtGoogleMapLat.Text
+            latLonInfo.Longitude = Me.txtGoogleMapLon.Text
+            latLonInfo.IsGoogleMap = True
+            latLonInfo.LocalInfoName = ""
+            latLonInfo.Comment = ""
+            latLonInfo.GroupID = 0
 
-            mstLanLotInfo.IsPublicMember = Me.chkPublicMember.Checked
+            latLonInfo.IsPublicMember = Me.chkPublicMember.Checked
             ' The icon is drawn and the UI switched only after the record is stored, so a failed
             ' insert leaves the map unchanged.
-            If Me._mstLanLot.AddStockLatLon(mstLanLotInfo) Then
+            If Me._mstLatLon.AddStockLatLon(latLonInfo) Then
                 Dim locationLL As MpgCommon.PointLL = _
                    Me.ConvertMillisecond(Me.txtGoogleMapLat.Text, Me.txtGoogleMapLon.Text)
 
@@ -337,7 +337,7 @@ Partial Public Class frmAltalio
         If Windows.Forms.MessageBox.Show("緯度経度の登録情報を削除にしますか？", _
                                          "確認", MessageBoxButtons.OKCancel, _
                                          MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.OK Then
-            If Me._mstLanLot.DeleteStockLatLon(CommandLineControl.cmbInfo.StockNumber) Then
+            If Me._mstLatLon.DeleteStockLatLon(CommandLineControl.cmbInfo.StockNumber) Then
                 '銘柄を削除(Custom)
                 For i As Integer = 0 To Me._customList.Count - 1
                     If CType(Me._customList(i), MpgCustom.BaseObject).ID = "GoogleMap" Then
@@ -451,15 +451,15 @@ Partial Public Class frmAltalio
                     'Google map アイコンを作成
                     Me.CreateGoogleMapIcon(locationLL)
 
-                    Dim mstLanLotInfo As New MstLatLonInfo
-                    mstLanLotInfo.StockNumber = CommandLineControl.cmbInfo.StockNumber
-                    mstLanLotInfo.Latitude = Me.txtGoogleMapLat.Text
-                    mstLanLotInfo.Longitude = Me.txtGoogleMapLon.Text
-                    mstLanLotInfo.IsPublicMember = Me.chkPublicMember.Checked
+                    Dim latLonInfo As New MstLatLonInfo
+                    latLonInfo.StockNumber = CommandLineControl.cmbInfo.StockNumber
+                    latLonInfo.Latitude = Me.txtGoogleMapLat.Text
+                    latLonInfo.Longitude = Me.txtGoogleMapLon.Text
+                    latLonInfo.IsPublicMember = Me.chkPublicMember.Checked
 
                     ' Any exception from converting, moving, drawing or saving shows the same
                     ' error message.
-                    Me._mstLanLot.UpdateStockLatLon(mstLanLotInfo)
+                    Me._mstLatLon.UpdateStockLatLon(latLonInfo)
 
                 Catch ex As Exception
                     Windows.Forms.MessageBox.Show("緯度経度の設定に失敗しました。", "エラー", _

@@ -19,7 +19,7 @@ Partial Public Class frmAltalio
                     Case DrawMode.Rectangle
                         ' Dragging needs the anchor corner already in the list; with no points the
                         ' move falls to the hover branch below.
-                        If e.Button = System.Windows.Forms.MouseButtons.Left AndAlso _rectLanLotList.Count >= 1 Then
+                        If e.Button = System.Windows.Forms.MouseButtons.Left AndAlso _rectLatLonList.Count >= 1 Then
                             Dim points As Point() = New Point(0) {}
                             points(0) = e.Location
                             Dim ptllList As PointLL() = ConvertLatLon(points)
@@ -28,14 +28,14 @@ Partial Public Class frmAltalio
                                     ' In None state index 0 is the fixed anchor and index 1 is
                                     ' replaced by the cursor point on every move, so the list
                                     ' holds exactly two corners afterwards.
-                                    If Me._rectLanLotList.Count > 1 Then
-                                        Me._rectLanLotList.RemoveAt(1) ' リストが0個の場合はエラーになるため
+                                    If Me._rectLatLonList.Count > 1 Then
+                                        Me._rectLatLonList.RemoveAt(1) ' リストが0個の場合はエラーになるため
                                     End If
-                                    Me._rectLanLotList.Add(ptllList(0))
+                                    Me._rectLatLonList.Add(ptllList(0))
                                     CreateRectangleObject()
                                 Case RectangleState.Move
-                                    Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLanLotList(0)})
-                                    Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLanLotList(1)})
+                                    Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(0)})
+                                    Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(1)})
                                     ' 座標取得
                                     Dim w As Integer = Math.Abs(ptlist1(0).X - ptlist2(0).X)
                                     Dim h As Integer = Math.Abs(ptlist1(0).Y - ptlist2(0).Y)
@@ -47,9 +47,9 @@ Partial Public Class frmAltalio
                                     Dim ep As New Point(sp.X + w, sp.Y + h)
                                     Dim ptll1 As PointLL() = ConvertLatLon(New Point() {sp})
                                     Dim ptll2 As PointLL() = ConvertLatLon(New Point() {ep})
-                                    Me._rectLanLotList.Clear()
-                                    Me._rectLanLotList.Add(ptll1(0))
-                                    Me._rectLanLotList.Add(ptll2(0))
+                                    Me._rectLatLonList.Clear()
+                                    Me._rectLatLonList.Add(ptll1(0))
+                                    Me._rectLatLonList.Add(ptll2(0))
                                     CreateRectangleObject()
                                 Case RectangleState.Resize
                                     ' Zones run like a 3×3 grid without its centre: 0 top-left, 1
@@ -58,8 +58,8 @@ Partial Public Class frmAltalio
                                     ' corner 1 as the bottom-right one. That holds because the
                                     ' hover branch below sorts the corners before a drag starts.
                                     ' Any other zone value leaves both corners unchanged.
-                                    Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLanLotList(0)})
-                                    Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLanLotList(1)})
+                                    Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(0)})
+                                    Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(1)})
                                     ' TransFormZone -1 のケースはない
                                     Select Case Me._transformZone
                                         Case 0
@@ -87,9 +87,9 @@ Partial Public Class frmAltalio
 
                                     Dim ptll1 As PointLL() = ConvertLatLon(New Point() {ptlist1(0)})
                                     Dim ptll2 As PointLL() = ConvertLatLon(New Point() {ptlist2(0)})
-                                    Me._rectLanLotList.Clear()
-                                    Me._rectLanLotList.Add(ptll1(0))
-                                    Me._rectLanLotList.Add(ptll2(0))
+                                    Me._rectLatLonList.Clear()
+                                    Me._rectLatLonList.Add(ptll1(0))
+                                    Me._rectLatLonList.Add(ptll2(0))
                                     CreateRectangleObject()
                             End Select
                         Else
@@ -100,8 +100,8 @@ Partial Public Class frmAltalio
                                 ' bottom-right one. The Move and Resize cases depend on this
                                 ' order. A resize that pulls one edge past the other is put back
                                 ' in order on the next move without the left button.
-                                Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLanLotList(0)})
-                                Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLanLotList(1)})
+                                Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(0)})
+                                Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(1)})
                                 Dim p1x As Integer, p1y As Integer, p2x As Integer, p2y As Integer
                                 If (ptlist1(0).X < ptlist2(0).X) Then
                                     p1x = ptlist1(0).X : p2x = ptlist2(0).X
@@ -115,9 +115,9 @@ Partial Public Class frmAltalio
                                 End If
                                 Dim ptll1 As PointLL() = ConvertLatLon(New Point() {New Point(p1x, p1y)})
                                 Dim ptll2 As PointLL() = ConvertLatLon(New Point() {New Point(p2x, p2y)})
-                                Me._rectLanLotList.Clear()
-                                Me._rectLanLotList.Add(ptll1(0))
-                                Me._rectLanLotList.Add(ptll2(0))
+                                Me._rectLatLonList.Clear()
+                                Me._rectLatLonList.Add(ptll1(0))
+                                Me._rectLatLonList.Add(ptll2(0))
 
                                 Dim rect As Rectangle = DrawObject.DrawRectangle(New Point(p1x, p1y), New Point(p2x, p2y))
                                 ' The state for the next drag is chosen only while the cursor is
@@ -572,7 +572,7 @@ Partial Public Class frmAltalio
         Me._utxtY.Text = String.Empty
         Me._utxtWidth.Text = String.Empty
         Me._utxtHeight.Text = String.Empty
-        Me._rectLanLotList.Clear()
+        Me._rectLatLonList.Clear()
 
         ' 折れ線クリア
         Me._polylinePointList.Clear()
