@@ -101,8 +101,8 @@ Public Class Converter
     ''' that, dropping the seconds. For example, 90000 gives "1 分 30 秒", 3600000 gives "60 分" and
     ''' 3660000 gives "1 時間 1 分".
     ''' </summary>
-    Public Shared Function ToUnitTime(ByVal milisecond As Long) As String
-        Dim fractionSec As Double = milisecond / 1000.0R
+    Public Shared Function ToUnitTime(ByVal millisecond As Long) As String
+        Dim fractionSec As Double = millisecond / 1000.0R
 
         If fractionSec <= 60.0R Then
             Return String.Format("{0} 秒", CLng(fractionSec).ToString("#0"))

@@ -201,7 +201,7 @@ Public Class DBLatLon
                 Dim str As String = "地域情報" & CStr(latlonid)
                 ExecuteNonQuery("UPDATE 緯度経度マスタ SET 名称 = '" & str & "' WHERE ID =" & CStr(latlonid))
             End If
-            Comit()
+            Commit()
             Return latlonid
         Catch ex As Exception
             ' 失敗したので元に戻す
@@ -243,7 +243,7 @@ Public Class DBLatLon
             ExecuteNonQuery(strSql.ToString)
             '編集日の更新
             UpdateStockEditDate(info.StockNumber)
-            Comit()
+            Commit()
             Return True
         Catch ex As Exception
             ' 失敗したので元に戻す
@@ -273,7 +273,7 @@ Public Class DBLatLon
         Try
             BeginTransaction()
             ExecuteNonQuery(strSql.ToString)
-            Comit()
+            Commit()
             Return True
         Catch ex As Exception
             ' 失敗したので元に戻す
@@ -300,7 +300,7 @@ Public Class DBLatLon
             ExecuteNonQuery(strSql.ToString)
             '編集日の更新
             UpdateStockEditDate(info.StockNumber)
-            Comit()
+            Commit()
             Return True
         Catch ex As Exception
             ' 失敗したので元に戻す
@@ -329,7 +329,7 @@ Public Class DBLatLon
             ' The re-read runs inside the open transaction, so it sees the uncommitted update. It
             ' gives Nothing on a read error, and the update is committed all the same.
             Dim retInfo As MstLatLonInfo = GetStockLatLonInfo(info.StockNumber)
-            Comit()
+            Commit()
             Return retInfo
         Catch ex As Exception
             ' 失敗したので元に戻す
@@ -351,7 +351,7 @@ Public Class DBLatLon
         Try
             BeginTransaction()
             ExecuteNonQuery(strSql.ToString)
-            Comit()
+            Commit()
             Return True
         Catch ex As Exception
             ' 失敗したので元に戻す
@@ -370,7 +370,7 @@ Public Class DBLatLon
             BeginTransaction()
             ExecuteNonQuery(strSql.ToString)
             UpdateStockEditDate(stockNumber)
-            Comit()
+            Commit()
             Return True
         Catch ex As Exception
             ' 失敗したので元に戻す

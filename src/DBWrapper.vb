@@ -112,7 +112,7 @@ Public MustInherit Class DBWrapper
     ''' COMMIT
     ''' </summary>
     ''' <remarks></remarks>
-    Protected Sub Comit()
+    Protected Sub Commit()
         ' COMMIT
         Try
             ' Without a transaction, earlier statements are already permanent. Commit errors are

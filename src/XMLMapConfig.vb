@@ -114,7 +114,7 @@ Public Class XMLMapConfig
         '取得時のスケール : String
         tAltalio.Columns.Add("ReservedScale", GetType(String))
 
-        ' Latitude, Longitude, FreeWord and both image directories start empty, so GetFildes
+        ' Latitude, Longitude, FreeWord and both image directories start empty, so GetFields
         ' returns String.Empty for them until they are set.
         row = tAltalio.NewRow
         row.Item("Latitude") = ""
@@ -146,15 +146,15 @@ Public Class XMLMapConfig
     ''' is written straight to the file at SystemProperty.MapConfigPath, and then the DataSet is
     ''' reloaded from that file. The reload replaces any in-memory edits not yet written.
     ''' </summary>
-    Public Shared Function AddFileds(ByVal filedsName As String, ByVal value As String) As Boolean
+    Public Shared Function AddFields(ByVal fieldName As String, ByVal value As String) As Boolean
         Try
-            If (dsMapConfig.Tables("Altalio").Columns.Contains(filedsName)) Then
-                dsMapConfig.Tables("Altalio").Rows.Item(0).Item(filedsName) = value
+            If (dsMapConfig.Tables("Altalio").Columns.Contains(fieldName)) Then
+                dsMapConfig.Tables("Altalio").Rows.Item(0).Item(fieldName) = value
                 Return True
             Else
                 ' When the file at SystemProperty.MapConfigPath does not exist, this returns False
                 ' and neither the file nor the DataSet changes.
-                Return MakeNodeValue("Altalio", filedsName, value)
+                Return MakeNodeValue("Altalio", fieldName, value)
             End If
         Catch ex As System.Exception
             Logger.LogWrite(ex.Message, Logger.MessageType.Err, ex)
@@ -210,10 +210,10 @@ Public Class XMLMapConfig
     ''' Returns String.Empty for an unknown column, an empty or DBNull value (DBNull.ToString is
     ''' empty), or any error. Callers cannot tell these cases apart.
     ''' </summary>
-    Public Shared Function GetFildes(ByVal filedsName As String) As String
+    Public Shared Function GetFields(ByVal fieldName As String) As String
         Try
-            If (CheckFildes(filedsName)) Then
-                Return dsMapConfig.Tables("Altalio").Rows.Item(0).Item(filedsName).ToString
+            If (CheckFields(fieldName)) Then
+                Return dsMapConfig.Tables("Altalio").Rows.Item(0).Item(fieldName).ToString
             Else
                 Return String.Empty
             End If
@@ -223,9 +223,9 @@ Public Class XMLMapConfig
         End Try
     End Function
 
-    Private Shared Function CheckFildes(ByVal filedsName As String) As Boolean
+    Private Shared Function CheckFields(ByVal fieldName As String) As Boolean
         Try
-            If (dsMapConfig.Tables("Altalio").Columns.Contains(filedsName) AndAlso dsMapConfig.Tables("Altalio").Rows.Item(0).Item(filedsName).ToString <> String.Empty) Then
+            If (dsMapConfig.Tables("Altalio").Columns.Contains(fieldName) AndAlso dsMapConfig.Tables("Altalio").Rows.Item(0).Item(fieldName).ToString <> String.Empty) Then
                 Return True
             Else
                 Return False

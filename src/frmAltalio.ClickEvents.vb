@@ -439,10 +439,10 @@ Partial Public Class frmAltalio
                         ' to -1, which MouseDown treats as "no resize zone".
                         _offsetsList.Clear()
                         _transformZone = -1
-                        Dim pointsBeforeLL() As Point = ConvertPixcel(New PointLL() {_rectLatLonList(0)})
+                        Dim pointsBeforeLL() As Point = ConvertPixel(New PointLL() {_rectLatLonList(0)})
 
                         '高さと幅を求める
-                        Dim pointsAfterLL() As Point = ConvertPixcel(New PointLL() {_rectLatLonList(1)})
+                        Dim pointsAfterLL() As Point = ConvertPixel(New PointLL() {_rectLatLonList(1)})
                         _utxtX.Text = pointsBeforeLL(0).X.ToString
                         _utxtY.Text = pointsBeforeLL(0).Y.ToString
                         _utxtWidth.Text = Math.Abs(pointsBeforeLL(0).X - pointsAfterLL(0).X)
@@ -472,8 +472,8 @@ Partial Public Class frmAltalio
                     If RectState = RectangleState.None Then
                         _rectLatLonList.Add(pointsLL(0))
                     ElseIf _rectLatLonList.Count = 2 Then
-                        Dim pointsBeforeLL() As Point = ConvertPixcel(New PointLL() {_rectLatLonList(0)})
-                        Dim pointsAfterLL() As Point = ConvertPixcel(New PointLL() {_rectLatLonList(1)})
+                        Dim pointsBeforeLL() As Point = ConvertPixel(New PointLL() {_rectLatLonList(0)})
+                        Dim pointsAfterLL() As Point = ConvertPixel(New PointLL() {_rectLatLonList(1)})
                         Dim rect As Rectangle = DrawObject.DrawRectangle(pointsBeforeLL(0), pointsAfterLL(0))
                         If rect.Contains(e.Location) Then
                             _transformZone = GetTransformZone(e.Location.X, e.Location.Y)

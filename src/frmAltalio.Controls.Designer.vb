@@ -34,7 +34,7 @@ Partial Class frmAltalio
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents txtGoogleMapLon As UtilityTextBox
     Friend WithEvents txtGoogleMapLat As UtilityTextBox
-    Friend WithEvents txtGoogelMapText As UtilityTextBox
+    Friend WithEvents txtGoogleMapText As UtilityTextBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents btnPublicGoogleMap As System.Windows.Forms.Button
     Friend WithEvents btnPrivateGoogleMap As System.Windows.Forms.Button

@@ -149,7 +149,7 @@ Partial Public Class frmAltalio
         Me.Label3 = New System.Windows.Forms.Label()
         Me.txtGoogleMapLon = New C_AltalioSim.UtilityTextBox()
         Me.txtGoogleMapLat = New C_AltalioSim.UtilityTextBox()
-        Me.txtGoogelMapText = New C_AltalioSim.UtilityTextBox()
+        Me.txtGoogleMapText = New C_AltalioSim.UtilityTextBox()
         Me.altalioContextMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.contextmenu25 = New System.Windows.Forms.ToolStripMenuItem()
         Me.contextmenu50 = New System.Windows.Forms.ToolStripMenuItem()
@@ -1295,7 +1295,7 @@ Partial Public Class frmAltalio
         Me.TabPage1.Controls.Add(Me.Label3)
         Me.TabPage1.Controls.Add(Me.txtGoogleMapLon)
         Me.TabPage1.Controls.Add(Me.txtGoogleMapLat)
-        Me.TabPage1.Controls.Add(Me.txtGoogelMapText)
+        Me.TabPage1.Controls.Add(Me.txtGoogleMapText)
         Me.TabPage1.Location = New System.Drawing.Point(4, 22)
         Me.TabPage1.Name = "TabPage1"
         Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
@@ -1447,16 +1447,16 @@ Partial Public Class frmAltalio
         Me.txtGoogleMapLat.TabIndex = 21
         Me.txtGoogleMapLat.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
-        'txtGoogelMapText
+        'txtGoogleMapText
         '
-        Me.txtGoogelMapText.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.txtGoogleMapText.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtGoogelMapText.ImeMode = System.Windows.Forms.ImeMode.Hiragana
-        Me.txtGoogelMapText.Location = New System.Drawing.Point(16, 104)
-        Me.txtGoogelMapText.MaxLength = 100
-        Me.txtGoogelMapText.Name = "txtGoogelMapText"
-        Me.txtGoogelMapText.Size = New System.Drawing.Size(270, 19)
-        Me.txtGoogelMapText.TabIndex = 20
+        Me.txtGoogleMapText.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtGoogleMapText.Location = New System.Drawing.Point(16, 104)
+        Me.txtGoogleMapText.MaxLength = 100
+        Me.txtGoogleMapText.Name = "txtGoogleMapText"
+        Me.txtGoogleMapText.Size = New System.Drawing.Size(270, 19)
+        Me.txtGoogleMapText.TabIndex = 20
         '
         'altalioContextMenu
         '

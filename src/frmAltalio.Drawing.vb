@@ -15,7 +15,7 @@ Partial Public Class frmAltalio
     Private Sub AlterTextAlignTextObject(ByVal tsmi As ToolStripMenuItem)
 
         Dim tsmiDrop As ToolStripMenuItem = Nothing
-        Dim titel As String = String.Empty
+        Dim idPrefix As String = String.Empty
         Dim tsmiParent As ToolStripMenuItem = Nothing
         Dim tsmiParentDrop As ToolStripMenuItem = Nothing
 
@@ -32,28 +32,28 @@ Partial Public Class frmAltalio
                 tsmiParent = tsmiBookmarkTextAlign
                 tsmiParentDrop = dropBookmarkTextAlign
                 iconKind = IconType.Pin
-                titel = "PinPoint"
+                idPrefix = "PinPoint"
             Case tsmi Is tsmiBookmarkTextAlignLeft, tsmi Is dropBookmarkTextAlignLeft
                 tsmi = tsmiBookmarkTextAlignLeft
                 tsmiDrop = dropBookmarkTextAlignLeft
                 tsmiParent = tsmiBookmarkTextAlign
                 tsmiParentDrop = dropBookmarkTextAlign
                 iconKind = IconType.Pin
-                titel = "PinPoint"
+                idPrefix = "PinPoint"
             Case tsmi Is tsmiBookmarkTextAlignTop, tsmi Is dropBookmarkTextAlignTop
                 tsmi = tsmiBookmarkTextAlignTop
                 tsmiDrop = dropBookmarkTextAlignTop
                 tsmiParent = tsmiBookmarkTextAlign
                 tsmiParentDrop = dropBookmarkTextAlign
                 iconKind = IconType.Pin
-                titel = "PinPoint"
+                idPrefix = "PinPoint"
             Case tsmi Is tsmiBookmarkTextAlignBottom, tsmi Is dropBookmarkTextAlignBottom
                 tsmi = tsmiBookmarkTextAlignBottom
                 tsmiDrop = dropBookmarkTextAlignBottom
                 tsmiParent = tsmiBookmarkTextAlign
                 tsmiParentDrop = dropBookmarkTextAlign
                 iconKind = IconType.Pin
-                titel = "PinPoint"
+                idPrefix = "PinPoint"
 
             Case tsmi Is tsmiGoogleMapTextAlignRight, tsmi Is dropGoogleMapTextAlignRight
                 tsmi = tsmiGoogleMapTextAlignRight
@@ -61,28 +61,28 @@ Partial Public Class frmAltalio
                 tsmiParent = tsmiGoogleMapTextAlign
                 tsmiParentDrop = dropGoogleMapTextAlign
                 iconKind = IconType.GoogleMap
-                titel = "GoogleMap"
+                idPrefix = "GoogleMap"
             Case tsmi Is tsmiGoogleMapTextAlignLeft, tsmi Is dropGoogleMapTextAlignLeft
                 tsmi = tsmiGoogleMapTextAlignLeft
                 tsmiDrop = dropGoogleMapTextAlignLeft
                 tsmiParent = tsmiGoogleMapTextAlign
                 tsmiParentDrop = dropGoogleMapTextAlign
                 iconKind = IconType.GoogleMap
-                titel = "GoogleMap"
+                idPrefix = "GoogleMap"
             Case tsmi Is tsmiGoogleMapTextAlignTop, tsmi Is dropGoogleMapTextAlignTop
                 tsmi = tsmiGoogleMapTextAlignTop
                 tsmiDrop = dropGoogleMapTextAlignTop
                 tsmiParent = tsmiGoogleMapTextAlign
                 tsmiParentDrop = dropGoogleMapTextAlign
                 iconKind = IconType.GoogleMap
-                titel = "GoogleMap"
+                idPrefix = "GoogleMap"
             Case tsmi Is tsmiGoogleMapTextAlignBottom, tsmi Is dropGoogleMapTextAlignBottom
                 tsmi = tsmiGoogleMapTextAlignBottom
                 tsmiDrop = dropGoogleMapTextAlignBottom
                 tsmiParent = tsmiGoogleMapTextAlign
                 tsmiParentDrop = dropGoogleMapTextAlign
                 iconKind = IconType.GoogleMap
-                titel = "GoogleMap"
+                idPrefix = "GoogleMap"
 
             Case tsmi Is tsmiDistanceTextAlignRight, tsmi Is dropDistanceTextAlignRight
                 tsmi = tsmiDistanceTextAlignRight
@@ -90,28 +90,28 @@ Partial Public Class frmAltalio
                 tsmiParent = tsmiDistanceTextAlign
                 tsmiParentDrop = dropDistanceTextAlign
                 iconKind = IconType.PolyLine
-                titel = "EndPoint"
+                idPrefix = "EndPoint"
             Case tsmi Is tsmiDistanceTextAlignLeft, tsmi Is dropDistanceTextAlignLeft
                 tsmi = tsmiDistanceTextAlignLeft
                 tsmiDrop = dropDistanceTextAlignLeft
                 tsmiParent = tsmiDistanceTextAlign
                 tsmiParentDrop = dropDistanceTextAlign
                 iconKind = IconType.PolyLine
-                titel = "EndPoint"
+                idPrefix = "EndPoint"
             Case tsmi Is tsmiDistanceTextAlignTop, tsmi Is dropDistanceTextAlignTop
                 tsmi = tsmiDistanceTextAlignTop
                 tsmiDrop = dropDistanceTextAlignTop
                 tsmiParent = tsmiDistanceTextAlign
                 tsmiParentDrop = dropDistanceTextAlign
                 iconKind = IconType.PolyLine
-                titel = "EndPoint"
+                idPrefix = "EndPoint"
             Case tsmi Is tsmiDistanceTextAlignBottom, tsmi Is dropDistanceTextAlignBottom
                 tsmi = tsmiDistanceTextAlignBottom
                 tsmiDrop = dropDistanceTextAlignBottom
                 tsmiParent = tsmiDistanceTextAlign
                 tsmiParentDrop = dropDistanceTextAlign
                 iconKind = IconType.PolyLine
-                titel = "EndPoint"
+                idPrefix = "EndPoint"
         End Select
 
         ' Clicking the checked item unchecks it, and clicking another checks it. All siblings are
@@ -148,7 +148,7 @@ Partial Public Class frmAltalio
         ' Every object whose ID begins with the prefix is re-offset, so all objects of that group
         ' follow the new alignment. Each such object must be a TextObject or the cast throws.
         For Each baseObj As BaseObject In _customList
-            If baseObj.ID.StartsWith(titel) Then
+            If baseObj.ID.StartsWith(idPrefix) Then
                 Dim textObj As TextObject = CType(baseObj, TextObject)
                 textObj.Offset = GetTextObjectOffset(textObj.Title, iconKind)
             End If
@@ -252,8 +252,8 @@ Partial Public Class frmAltalio
 
         Dim zone As Long = -1
         If _rectLatLonList.Count >= 2 Then
-            Dim pixelPoint As Point() = Me.ConvertPixcel(New PointLL() {_rectLatLonList(0)})
-            Dim pixelPoint2 As Point() = Me.ConvertPixcel(New PointLL() {_rectLatLonList(1)})
+            Dim pixelPoint As Point() = Me.ConvertPixel(New PointLL() {_rectLatLonList(0)})
+            Dim pixelPoint2 As Point() = Me.ConvertPixel(New PointLL() {_rectLatLonList(1)})
             Dim x1 As Long
             Dim x2 As Long
             Dim y1 As Long
@@ -398,10 +398,10 @@ Partial Public Class frmAltalio
     End Sub
 
     ''' <summary>
-    ''' The label text comes in as titel and its offset is computed from it, so the alignment chosen
+    ''' The label text comes in as title and its offset is computed from it, so the alignment chosen
     ''' for the "EndPoint" group also applies to a newly drawn end marker.
     ''' </summary>
-    Private Sub CreatePolyLineEndPoint(ByVal ptll As PointLL, ByRef titel As String)
+    Private Sub CreatePolyLineEndPoint(ByVal ptll As PointLL, ByRef title As String)
 
         For intIndex As Integer = 0 To _customList.Count - 1
 
@@ -427,7 +427,7 @@ Partial Public Class frmAltalio
         endText.brush = Brushes.White
         endText.TextColor = Color.Black
         endText.Point = ptll
-        endText.Title = titel
+        endText.Title = title
         endText.TitleFont = New Font("MS UI Gothic", 12, FontStyle.Bold, GraphicsUnit.Pixel)
         endText.BallonStyle = MpgCustomEnum.BallonStyleEnum.None
         endText.OriginStyle = MpgCustomEnum.OriginStyleEnum.None
@@ -564,9 +564,9 @@ Partial Public Class frmAltalio
             End If
         Next
 
-        Dim uvalidCount As Integer = _polylinePointList.Where(Function(pl) pl.Status = PolyLineInfo.PointStatus.Invalid).Count
+        Dim invalidCount As Integer = _polylinePointList.Where(Function(pl) pl.Status = PolyLineInfo.PointStatus.Invalid).Count
 
-        If uvalidCount = 0 Then
+        If invalidCount = 0 Then
             Me.tsbRedo.Enabled = False
         End If
 
@@ -610,8 +610,8 @@ Partial Public Class frmAltalio
         Dim pixelPoint2 As Point()
 
         If _rectLatLonList.Count = 2 Then
-            pixelPoint = Me.ConvertPixcel(New PointLL() {_rectLatLonList(0)})
-            pixelPoint2 = Me.ConvertPixcel(New PointLL() {_rectLatLonList(1)})
+            pixelPoint = Me.ConvertPixel(New PointLL() {_rectLatLonList(0)})
+            pixelPoint2 = Me.ConvertPixel(New PointLL() {_rectLatLonList(1)})
             x2 = Math.Abs(pixelPoint(0).X - pixelPoint2(0).X)
             y2 = Math.Abs(pixelPoint(0).Y - pixelPoint2(0).Y)
 

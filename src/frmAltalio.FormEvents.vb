@@ -169,44 +169,44 @@ Partial Public Class frmAltalio
             Dim lon As String = String.Empty
             ' The screen center is stored as WGS84 text.
             Me.DisplayLatLon(centerLL, Datum.WGS84, lat, lon)
-            XMLMapConfig.AddFileds("Latitude", lat)
-            XMLMapConfig.AddFileds("Longitude", lon)
-            XMLMapConfig.AddFileds("Scale", Me.altalioMap.MapScale.ToString)
-            XMLMapConfig.AddFileds("Palette", Me.tscPaletteStyle.SelectedIndex.ToString)
+            XMLMapConfig.AddFields("Latitude", lat)
+            XMLMapConfig.AddFields("Longitude", lon)
+            XMLMapConfig.AddFields("Scale", Me.altalioMap.MapScale.ToString)
+            XMLMapConfig.AddFields("Palette", Me.tscPaletteStyle.SelectedIndex.ToString)
             ' Check states are stored as "1" or "0".
-            XMLMapConfig.AddFileds("Centermark", IIf(Me.tsmiCenterMark.Checked, 1, 0).ToString)
-            XMLMapConfig.AddFileds("BookmarkIcon", IIf(Me.tsmiBookmarkIcon.Checked, 1, 0).ToString)
-            XMLMapConfig.AddFileds("GooglemapIcon", IIf(Me.tsmiGoogleMapIcon.Checked, 1, 0).ToString)
-            XMLMapConfig.AddFileds("Sidebar", IIf(Me.tsmiSidebar.Checked, 1, 0).ToString)
-            XMLMapConfig.AddFileds("SelectTabpage", Me.tabSidebar.SelectedIndex.ToString)
+            XMLMapConfig.AddFields("Centermark", IIf(Me.tsmiCenterMark.Checked, 1, 0).ToString)
+            XMLMapConfig.AddFields("BookmarkIcon", IIf(Me.tsmiBookmarkIcon.Checked, 1, 0).ToString)
+            XMLMapConfig.AddFields("GooglemapIcon", IIf(Me.tsmiGoogleMapIcon.Checked, 1, 0).ToString)
+            XMLMapConfig.AddFields("Sidebar", IIf(Me.tsmiSidebar.Checked, 1, 0).ToString)
+            XMLMapConfig.AddFields("SelectTabpage", Me.tabSidebar.SelectedIndex.ToString)
 
             '表示文字列
             If CommandLineControl.cmbInfo.IsUseStockCode Then
-                XMLMapConfig.AddFileds("ShowTextIndex", Me.tscShowString.SelectedIndex.ToString)
+                XMLMapConfig.AddFields("ShowTextIndex", Me.tscShowString.SelectedIndex.ToString)
             ElseIf Me.tscShowString.SelectedIndex >= 1 Then
                 ' Without stock codes, indices from 1 up are saved one higher: index 2 is saved as
                 ' 3, while 0 stays 0. Whatever reads ShowTextIndex back has to undo this shift.
-                XMLMapConfig.AddFileds("ShowTextIndex", (Me.tscShowString.SelectedIndex + 1).ToString)
+                XMLMapConfig.AddFields("ShowTextIndex", (Me.tscShowString.SelectedIndex + 1).ToString)
             Else
-                XMLMapConfig.AddFileds("ShowTextIndex", Me.tscShowString.SelectedIndex.ToString)
+                XMLMapConfig.AddFields("ShowTextIndex", Me.tscShowString.SelectedIndex.ToString)
             End If
 
-            XMLMapConfig.AddFileds("FreeWord", Me._freeword)
-            XMLMapConfig.AddFileds("GoogleMapText", Me.txtGoogelMapText.Text)
-            XMLMapConfig.AddFileds("ReservedScale", Me._utxtScale.Text)
+            XMLMapConfig.AddFields("FreeWord", Me._freeword)
+            XMLMapConfig.AddFields("GoogleMapText", Me.txtGoogleMapText.Text)
+            XMLMapConfig.AddFields("ReservedScale", Me._utxtScale.Text)
 
             'ブックマークの文字位置
             For Each bookmarkItem As ToolStripMenuItem In Me.tsmiBookmarkTextAlign.DropDownItems
                 If bookmarkItem.Checked Then
                     Select Case True
                         Case bookmarkItem Is Me.tsmiBookmarkTextAlignRight
-                            XMLMapConfig.AddFileds("BookmarkTextAlign", "1")
+                            XMLMapConfig.AddFields("BookmarkTextAlign", "1")
                         Case bookmarkItem Is Me.tsmiBookmarkTextAlignLeft
-                            XMLMapConfig.AddFileds("BookmarkTextAlign", "2")
+                            XMLMapConfig.AddFields("BookmarkTextAlign", "2")
                         Case bookmarkItem Is Me.tsmiBookmarkTextAlignTop
-                            XMLMapConfig.AddFileds("BookmarkTextAlign", "3")
+                            XMLMapConfig.AddFields("BookmarkTextAlign", "3")
                         Case bookmarkItem Is Me.tsmiBookmarkTextAlignBottom
-                            XMLMapConfig.AddFileds("BookmarkTextAlign", "4")
+                            XMLMapConfig.AddFields("BookmarkTextAlign", "4")
                     End Select
                 End If
             Next
@@ -216,13 +216,13 @@ Partial Public Class frmAltalio
                 If googleMapItem.Checked Then
                     Select Case True
                         Case googleMapItem Is Me.tsmiGoogleMapTextAlignRight
-                            XMLMapConfig.AddFileds("GooglemapTextAlign", "1")
+                            XMLMapConfig.AddFields("GooglemapTextAlign", "1")
                         Case googleMapItem Is Me.tsmiGoogleMapTextAlignLeft
-                            XMLMapConfig.AddFileds("GooglemapTextAlign", "2")
+                            XMLMapConfig.AddFields("GooglemapTextAlign", "2")
                         Case googleMapItem Is Me.tsmiGoogleMapTextAlignTop
-                            XMLMapConfig.AddFileds("GooglemapTextAlign", "3")
+                            XMLMapConfig.AddFields("GooglemapTextAlign", "3")
                         Case googleMapItem Is Me.tsmiGoogleMapTextAlignBottom
-                            XMLMapConfig.AddFileds("GooglemapTextAlign", "4")
+                            XMLMapConfig.AddFields("GooglemapTextAlign", "4")
                     End Select
                 End If
             Next
@@ -232,13 +232,13 @@ Partial Public Class frmAltalio
                 If distanceItem.Checked Then
                     Select Case True
                         Case distanceItem Is Me.tsmiDistanceTextAlignRight
-                            XMLMapConfig.AddFileds("MeasureTextAlign", "1")
+                            XMLMapConfig.AddFields("MeasureTextAlign", "1")
                         Case distanceItem Is Me.tsmiDistanceTextAlignLeft
-                            XMLMapConfig.AddFileds("MeasureTextAlign", "2")
+                            XMLMapConfig.AddFields("MeasureTextAlign", "2")
                         Case distanceItem Is Me.tsmiDistanceTextAlignTop
-                            XMLMapConfig.AddFileds("MeasureTextAlign", "3")
+                            XMLMapConfig.AddFields("MeasureTextAlign", "3")
                         Case distanceItem Is Me.tsmiDistanceTextAlignBottom
-                            XMLMapConfig.AddFileds("MeasureTextAlign", "4")
+                            XMLMapConfig.AddFields("MeasureTextAlign", "4")
                     End Select
                 End If
             Next

@@ -34,8 +34,8 @@ Partial Public Class frmAltalio
                                     Me._rectLatLonList.Add(ptllList(0))
                                     CreateRectangleObject()
                                 Case RectangleState.Move
-                                    Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(0)})
-                                    Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(1)})
+                                    Dim ptlist1 As Point() = ConvertPixel(New PointLL() {Me._rectLatLonList(0)})
+                                    Dim ptlist2 As Point() = ConvertPixel(New PointLL() {Me._rectLatLonList(1)})
                                     ' 座標取得
                                     Dim w As Integer = Math.Abs(ptlist1(0).X - ptlist2(0).X)
                                     Dim h As Integer = Math.Abs(ptlist1(0).Y - ptlist2(0).Y)
@@ -58,8 +58,8 @@ Partial Public Class frmAltalio
                                     ' corner 1 as the bottom-right one. That holds because the
                                     ' hover branch below sorts the corners before a drag starts.
                                     ' Any other zone value leaves both corners unchanged.
-                                    Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(0)})
-                                    Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(1)})
+                                    Dim ptlist1 As Point() = ConvertPixel(New PointLL() {Me._rectLatLonList(0)})
+                                    Dim ptlist2 As Point() = ConvertPixel(New PointLL() {Me._rectLatLonList(1)})
                                     ' TransFormZone -1 のケースはない
                                     Select Case Me._transformZone
                                         Case 0
@@ -100,8 +100,8 @@ Partial Public Class frmAltalio
                                 ' bottom-right one. The Move and Resize cases depend on this
                                 ' order. A resize that pulls one edge past the other is put back
                                 ' in order on the next move without the left button.
-                                Dim ptlist1 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(0)})
-                                Dim ptlist2 As Point() = ConvertPixcel(New PointLL() {Me._rectLatLonList(1)})
+                                Dim ptlist1 As Point() = ConvertPixel(New PointLL() {Me._rectLatLonList(0)})
+                                Dim ptlist2 As Point() = ConvertPixel(New PointLL() {Me._rectLatLonList(1)})
                                 Dim p1x As Integer, p1y As Integer, p2x As Integer, p2y As Integer
                                 If (ptlist1(0).X < ptlist2(0).X) Then
                                     p1x = ptlist1(0).X : p2x = ptlist2(0).X
@@ -283,20 +283,20 @@ Partial Public Class frmAltalio
     ''' without a case only make the round trip through pixels.
     ''' </summary>
     Private Function GetIconPointLL(ByVal ptll As PointLL, ByVal type As IconType) As PointLL
-        Dim ptPixcel As Point() = Me.ConvertPixcel(New PointLL() {ptll})
+        Dim ptPixel As Point() = Me.ConvertPixel(New PointLL() {ptll})
         ' Pointはアイコンの左隅を指定
         Select Case type
             Case IconType.Pin
-                ptPixcel(0).X -= 7
-                ptPixcel(0).Y -= 5
+                ptPixel(0).X -= 7
+                ptPixel(0).Y -= 5
             Case IconType.GoogleMap
-                ptPixcel(0).X += 1
-                ptPixcel(0).Y -= 10
+                ptPixel(0).X += 1
+                ptPixel(0).Y -= 10
             Case IconType.LocalInfo
-                ptPixcel(0).X += 1
-                ptPixcel(0).Y -= 10
+                ptPixel(0).X += 1
+                ptPixel(0).Y -= 10
         End Select
-        Dim ptllReturn As PointLL() = Me.ConvertLatLon(New Point() {ptPixcel(0)})
+        Dim ptllReturn As PointLL() = Me.ConvertLatLon(New Point() {ptPixel(0)})
         Return ptllReturn(0)
     End Function
 
@@ -505,7 +505,7 @@ Partial Public Class frmAltalio
         textObject.brush = Brushes.White
         textObject.TextColor = Color.Black
         textObject.Point = Me.GetIconPointLL(ptll, IconType.GoogleMap)
-        textObject.Title = Me.txtGoogelMapText.Text
+        textObject.Title = Me.txtGoogleMapText.Text
         textObject.TitleFont = New Font("MS UI Gothic", 12, FontStyle.Bold, GraphicsUnit.Pixel)
         textObject.OriginStyle = OriginStyleEnum.IconPoint
         textObject.IconZoom = IconZoomLevelEnum.Magnify

@@ -167,7 +167,7 @@ Partial Public Class frmAltalio
 
     End Sub
 
-    Private Function ConvertPixcel(ByVal ptll() As PointLL) As Point()
+    Private Function ConvertPixel(ByVal ptll() As PointLL) As Point()
 
         Return altalioMap.Convert(ptll)
 
@@ -529,8 +529,8 @@ Partial Public Class frmAltalio
     Private Sub GetMapConfig()
 
         Try
-            Dim lat As String = XMLMapConfig.GetFildes("Latitude")
-            Dim lon As String = XMLMapConfig.GetFildes("Longitude")
+            Dim lat As String = XMLMapConfig.GetFields("Latitude")
+            Dim lon As String = XMLMapConfig.GetFields("Longitude")
 
             '座標の確認
             If CheckLatLon(lat, lon) Then
@@ -541,7 +541,7 @@ Partial Public Class frmAltalio
                 Me.statusLat.Text = "緯度：" & lat & "度" : Me.statusLon.Text = "経度：" & lon & "度"
             End If
             '縮尺の設定
-            Me.altalioMap.MapScale = CInt(XMLMapConfig.GetFildes("Scale"))
+            Me.altalioMap.MapScale = CInt(XMLMapConfig.GetFields("Scale"))
 
             '地図の配色の復元
             Dim results() As String = Me.altalioMap.EnumStyleName()
@@ -555,15 +555,15 @@ Partial Public Class frmAltalio
             AddHandler Me.tscPaletteStyle.SelectedIndexChanged, AddressOf ToolStripComboBox_SelectedIndexChanged
             ' A saved palette index beyond the style names listed throws here, and the single
             ' Catch then skips every setting below.
-            Me.tscPaletteStyle.SelectedItem = Me.tscPaletteStyle.Items(CInt(XMLMapConfig.GetFildes("Palette")))
+            Me.tscPaletteStyle.SelectedItem = Me.tscPaletteStyle.Items(CInt(XMLMapConfig.GetFields("Palette")))
 
-            _freeword = XMLMapConfig.GetFildes("FreeWord")
+            _freeword = XMLMapConfig.GetFields("FreeWord")
             ' The DataSource is bound before the handler is attached, so binding does not run the
             ' handler with a half-restored selection.
             Me.tscShowString.ComboBox.DataSource = CreateShowStringDt(_freeword)
             Me.tscShowString.ComboBox.DisplayMember = "Text" : Me.tscShowString.ComboBox.ValueMember = "Value"
             AddHandler Me.tscShowString.SelectedIndexChanged, AddressOf ToolStripComboBox_SelectedIndexChanged
-            Dim index As Integer = CInt(XMLMapConfig.GetFildes("ShowTextIndex"))
+            Dim index As Integer = CInt(XMLMapConfig.GetFields("ShowTextIndex"))
             If CommandLineControl.cmbInfo.IsUseStockCode Then
                 Me.tscShowString.SelectedIndex = index
             Else
@@ -579,31 +579,31 @@ Partial Public Class frmAltalio
             ToolStripComboBox_SelectedIndexChanged(Me.tscShowString, New System.EventArgs)
 
             'センターマークの有無
-            If CInt(XMLMapConfig.GetFildes("Centermark")) = 1 Then
+            If CInt(XMLMapConfig.GetFields("Centermark")) = 1 Then
                 Me.tsmiCenterMark.Checked = True : Me.altalioMap.CenterMarker = True
             End If
             'ブックマークアイコン
-            If CInt(XMLMapConfig.GetFildes("BookmarkIcon")) = 1 Then
+            If CInt(XMLMapConfig.GetFields("BookmarkIcon")) = 1 Then
                 Me.tsmiBookmarkIcon.Checked = True : Me.dropBookmarkIcon.Checked = True
             End If
             'GoogleMapアイコン
-            If CInt(XMLMapConfig.GetFildes("GooglemapIcon")) = 1 Then
+            If CInt(XMLMapConfig.GetFields("GooglemapIcon")) = 1 Then
                 Me.tsmiGoogleMapIcon.Checked = True : Me.dropGoogleMapIcon.Checked = True
             End If
 
             'サイドバーの表示
-            If CInt(XMLMapConfig.GetFildes("Sidebar")) = 1 Then
+            If CInt(XMLMapConfig.GetFields("Sidebar")) = 1 Then
                 Me.SplitContainer2.Panel2Collapsed = False : Me.tsmiSidebar.Checked = True
             Else
                 Me.SplitContainer2.Panel2Collapsed = True : Me.tsmiSidebar.Checked = False
             End If
-            Me.tabSidebar.SelectTab(CInt(XMLMapConfig.GetFildes("SelectTabpage")))
+            Me.tabSidebar.SelectTab(CInt(XMLMapConfig.GetFields("SelectTabpage")))
 
             'Googleマップの送る文字
-            Me.txtGoogelMapText.Text = XMLMapConfig.GetFildes("GoogleMapText")
+            Me.txtGoogleMapText.Text = XMLMapConfig.GetFields("GoogleMapText")
 
             '吹出し文字情報の位置保存(ブックマーク)
-            Select Case CInt(XMLMapConfig.GetFildes("BookmarkTextAlign"))
+            Select Case CInt(XMLMapConfig.GetFields("BookmarkTextAlign"))
                 Case 1
                     Me.tsmiBookmarkTextAlignRight.Checked = True
                     Me.dropBookmarkTextAlignRight.Checked = True
@@ -619,7 +619,7 @@ Partial Public Class frmAltalio
             End Select
 
             '吹出し文字情報の位置保存(GoogleMap)
-            Select Case CInt(XMLMapConfig.GetFildes("GooglemapTextAlign"))
+            Select Case CInt(XMLMapConfig.GetFields("GooglemapTextAlign"))
                 Case 1
                     Me.tsmiGoogleMapTextAlignRight.Checked = True
                     Me.dropGoogleMapTextAlignRight.Checked = True
@@ -635,7 +635,7 @@ Partial Public Class frmAltalio
             End Select
 
             '吹出し文字情報の位置保存(計測)
-            Select Case CInt(XMLMapConfig.GetFildes("MeasureTextAlign"))
+            Select Case CInt(XMLMapConfig.GetFields("MeasureTextAlign"))
                 Case 1
                     Me.tsmiDistanceTextAlignRight.Checked = True
                     Me.dropDistanceTextAlignRight.Checked = True
@@ -651,7 +651,7 @@ Partial Public Class frmAltalio
             End Select
 
             '拡大縮小のスケール値保存
-            _utxtScale.Text = XMLMapConfig.GetFildes("ReservedScale")
+            _utxtScale.Text = XMLMapConfig.GetFields("ReservedScale")
 
         Catch ex As Exception
             Logger.LogWrite(ex.Message, Logger.MessageType.Err, ex)

@@ -75,7 +75,7 @@ Public Class PointTests
         form.tsbChangeShowText.PerformClick()
         form.dropBookmarkTextAlignRight.PerformClick()
         form.dropGoogleMapIcon.PerformClick()
-        form.txtGoogelMapText.Text = "登録地点"
+        form.txtGoogleMapText.Text = "登録地点"
         Box(form, "_utxtScale").Text = "2500"
         form.status5000.PerformClick()
         form.Width = 1100
@@ -101,7 +101,7 @@ Public Class PointTests
             Assert.Equal("案内所", TextObjectOf(form, "PinPoint").Title)
             Assert.True(form.tsmiBookmarkTextAlignRight.Checked AndAlso form.dropBookmarkTextAlignRight.Checked)
             Assert.False(form.dropGoogleMapIcon.Checked)
-            Assert.Equal("登録地点", form.txtGoogelMapText.Text)
+            Assert.Equal("登録地点", form.txtGoogleMapText.Text)
             Assert.Equal(2500, form.altalioMap.MapScale)
             Assert.Equal(1100, form.Width)
         Finally
