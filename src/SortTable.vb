@@ -41,7 +41,7 @@ Public Class SortTable
     Public Function DataSort(ByVal dtOld As DataTable, ByVal sorttype As SortType, ByVal rowIndex As Integer) As DataTable
 
         Dim dtNew As DataTable = dtOld.Clone
-        Dim flg As Boolean
+        Dim isUnchanged As Boolean
         If (dtOld.Rows.Count <> 0) Then
             ' cRow counts the position in dtOld during the single loop that each case runs.
             Dim cRow As Integer
@@ -61,7 +61,7 @@ Public Class SortTable
                             cRow += 1
                         Next
                     Else
-                        flg = True
+                        isUnchanged = True
                     End If
                     Exit Select
 
@@ -80,7 +80,7 @@ Public Class SortTable
                             cRow += 1
                         Next
                     Else
-                        flg = True
+                        isUnchanged = True
                     End If
                     Exit Select
 
@@ -99,7 +99,7 @@ Public Class SortTable
                             cRow += 1
                         Next
                     Else
-                        flg = True
+                        isUnchanged = True
                     End If
                     Exit Select
 
@@ -114,12 +114,12 @@ Public Class SortTable
                         ' Moved row last. For example, A,B,C with index 0 gives B,C,A.
                         dtNew.ImportRow(oldRow)
                     Else
-                        flg = True
+                        isUnchanged = True
                     End If
                     Exit Select
             End Select
         End If
-        If (flg) Then Return dtOld
+        If (isUnchanged) Then Return dtOld
         Return dtNew
     End Function
 

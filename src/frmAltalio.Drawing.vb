@@ -375,9 +375,9 @@ Partial Public Class frmAltalio
 
         Dim iconImage As Image
         ' If the icon file is missing, the FileStream constructor throws and no marker is added.
-        Dim pwName As String = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") & "Map_Start.ico"
+        Dim iconPath As String = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") & "Map_Start.ico"
 
-        Using fsPoint As New System.IO.FileStream(pwName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+        Using fsPoint As New System.IO.FileStream(iconPath, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             iconImage = DrawObject.DrawImage(Image.FromStream(fsPoint, False), 32, 32)
             fsPoint.Close()
         End Using
@@ -415,9 +415,9 @@ Partial Public Class frmAltalio
         Dim endText As New TextObject
 
         Dim iconImage As Image
-        Dim pwName As String = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") & "Map_Start.ico"
+        Dim iconPath As String = Utils.AddBackslashEndsWith(SystemProperty.MapIconDir, "\") & "Map_Start.ico"
 
-        Using fsPoint As New System.IO.FileStream(pwName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+        Using fsPoint As New System.IO.FileStream(iconPath, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             iconImage = DrawObject.DrawImage(Image.FromStream(fsPoint, False), 32, 32)
             fsPoint.Close()
         End Using
@@ -605,29 +605,29 @@ Partial Public Class frmAltalio
 
         Dim img As Bitmap = Nothing
         Dim g As Graphics = Nothing
-        Dim x2, y2 As Integer
+        Dim imageWidth, imageHeight As Integer
         Dim pixelPoint As Point()
         Dim pixelPoint2 As Point()
 
         If _rectLatLonList.Count = 2 Then
             pixelPoint = Me.ConvertPixel(New PointLL() {_rectLatLonList(0)})
             pixelPoint2 = Me.ConvertPixel(New PointLL() {_rectLatLonList(1)})
-            x2 = Math.Abs(pixelPoint(0).X - pixelPoint2(0).X)
-            y2 = Math.Abs(pixelPoint(0).Y - pixelPoint2(0).Y)
+            imageWidth = Math.Abs(pixelPoint(0).X - pixelPoint2(0).X)
+            imageHeight = Math.Abs(pixelPoint(0).Y - pixelPoint2(0).Y)
 
         Else
 
-            x2 = Me.altalioMap.Width
-            y2 = Me.altalioMap.Height
+            imageWidth = Me.altalioMap.Width
+            imageHeight = Me.altalioMap.Height
 
         End If
 
         ' Each side must be 1 to 4096 pixels. If either check fails, nothing is saved and the form
         ' stays open.
-        If x2 > 4096 OrElse y2 > 4096 Then
+        If imageWidth > 4096 OrElse imageHeight > 4096 Then
             MessageBox.Show("矩形の範囲は4096ピクセル以下で選択してください。", "警告", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
-        ElseIf x2 < 1 OrElse y2 < 1 Then
+        ElseIf imageWidth < 1 OrElse imageHeight < 1 Then
             MessageBox.Show("矩形の範囲は1ピクセル以上で選択してください。", "警告", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
@@ -651,17 +651,17 @@ Partial Public Class frmAltalio
             Dim centerLatLon As PointLL() = New PointLL() {New PointLL(CInt((_rectLatLonList(0).X + _rectLatLonList(1).X) / 2), CInt((_rectLatLonList(0).Y + _rectLatLonList(1).Y) / 2))}
             Me.altalioMap.MapCenter = centerLatLon(0)
             Me.altalioMap.RePaint()
-            img = New Bitmap(x2, y2)
+            img = New Bitmap(imageWidth, imageHeight)
             g = Graphics.FromImage(img)
 
         End If
 
         If g IsNot Nothing Then g.Dispose() : img.Dispose()
-        img = New Bitmap(x2, y2)
+        img = New Bitmap(imageWidth, imageHeight)
         g = Graphics.FromImage(img)
 
         Try
-            Me.altalioMap.MapPrint(g, New Rectangle(0, 0, x2, y2), New PointF(1, 1))
+            Me.altalioMap.MapPrint(g, New Rectangle(0, 0, imageWidth, imageHeight), New PointF(1, 1))
             ' Saved through a FileStream: under Mono only managed file access maps the backslashes.
             Using fsImage As New System.IO.FileStream(Utils.AddBackslashEndsWith(SystemProperty.MapImageDir, "\") & CommandLineControl.cmbInfo.StockNumber & "p9.jpg", System.IO.FileMode.Create)
                 img.Save(fsImage, Imaging.ImageFormat.Jpeg)

@@ -266,8 +266,8 @@ Partial Public Class frmAltalio
             ' below and in AddressAnalySearch_End when there is no engine or no result.
             Me.tsbFindAddress.Enabled = False
 
-            Dim def As New ParamAnaly
-            def.Key = address
+            Dim param As New ParamAnaly
+            param.Key = address
             Dim mamtInstance As Mamt.MamtBase = MamtFactory.GetInstance(altalioMap.MapPath)
             If mamtInstance Is Nothing Then
                 MessageBox.Show("住所検索に失敗しました。", "検索失敗", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
@@ -279,7 +279,7 @@ Partial Public Class frmAltalio
             ' The result arrives through FindAddressAnalyFinish, and AddressAnalySearch_End passes
             ' it on to the UI thread.
             AddHandler fmamt.FindAddressAnalyFinish, New MamtBase.FindAddressAnalyFinishEventHandler(AddressOf AddressAnalySearch_End)
-            fmamt.FindAddressAnaly(def)
+            fmamt.FindAddressAnaly(param)
 
         End If
 
@@ -352,7 +352,7 @@ Partial Public Class frmAltalio
     ''' </summary>
     Private Sub ShowFindAddressLevel(ByVal adr As ResultAnaly)
 
-        Dim strlevel As String = String.Empty, str1 As String = "検索結果：", str2 As String = "　検索された場所は、正確ではない可能性があります。（メッセージを消す場合は、メッセージをクリックしてください。）"
+        Dim strlevel As String = String.Empty, strHeader As String = "検索結果：", strNotice As String = "　検索された場所は、正確ではない可能性があります。（メッセージを消す場合は、メッセージをクリックしてください。）"
 
         ' A link level not listed leaves strlevel empty, and the banner shows only the fixed text.
         Select Case adr.LinkLevel
@@ -374,7 +374,7 @@ Partial Public Class frmAltalio
                 strlevel = "小番レベル"
         End Select
 
-        Me.lblFindAddressLevel.Text = str1 & strlevel & str2
+        Me.lblFindAddressLevel.Text = strHeader & strlevel & strNotice
 
         ' Opening the message panel changes the top area, so the splitter is recalculated
         ' including the find-address bar and the panel.
