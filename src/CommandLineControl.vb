@@ -56,7 +56,7 @@ Public Class CommandLineControl
                         cmbInfo.UniqueName = sValue
                     Case "/us:"
                         ' Only exactly "1" sets True.
-                        cmbInfo.IsUseStockCode = IIf(sValue = "1", True, False)
+                        cmbInfo.IsUseStockCode = (sValue = "1")
                 End Select
             Next
             Return True

@@ -80,19 +80,19 @@ Public Class Converter
     ''' KB", and 1023 falls through to the byte text.
     ''' </summary>
     Public Shared Function ToUnitByte(ByVal value As Decimal) As String
-        If (ToRoundDown(CType(value / CDec(1024 ^ 4), Double), 0) > 0) Then Return CStr(CType((value / CDec(1024 ^ 4)).ToString("###,##0.##") + " TB", String))
-        If (ToRoundDown(CType(value / CDec(1024 ^ 3), Double), 0) > 0) Then Return CStr(CType((value / CDec(1024 ^ 3)).ToString("###,##0.##") + " GB", String))
-        If (ToRoundDown(CType(value / CDec(1024 ^ 2), Double), 0) > 0) Then Return CStr(CType((value / CDec(1024 ^ 2)).ToString("###,##0.##") + " MB", String))
-        If (ToRoundDown(CType(value / CDec(1024 ^ 1), Double), 0) > 0) Then Return CStr(CType((value / CDec(1024 ^ 1)).ToString("###,##0.##") + " KB", String))
-        Return CStr(CType(CType(value, Int32).ToString("###,##0") + " ﾊﾞｲﾄ", String))
+        If (ToRoundDown(CType(value / CDec(1024 ^ 4), Double), 0) > 0) Then Return (value / CDec(1024 ^ 4)).ToString("###,##0.##") + " TB"
+        If (ToRoundDown(CType(value / CDec(1024 ^ 3), Double), 0) > 0) Then Return (value / CDec(1024 ^ 3)).ToString("###,##0.##") + " GB"
+        If (ToRoundDown(CType(value / CDec(1024 ^ 2), Double), 0) > 0) Then Return (value / CDec(1024 ^ 2)).ToString("###,##0.##") + " MB"
+        If (ToRoundDown(CType(value / CDec(1024 ^ 1), Double), 0) > 0) Then Return (value / CDec(1024 ^ 1)).ToString("###,##0.##") + " KB"
+        Return CType(value, Int32).ToString("###,##0") + " ﾊﾞｲﾄ"
     End Function
 
     ''' <summary>
     ''' Switches to km from 1000 upward. For example, 1500 gives "1.5km" and 999 gives "999m".
     ''' </summary>
     Public Shared Function ToUnitDistance(ByVal value As Decimal) As String
-        If (ToRoundDown(CType(value / 1000, Double), 0) > 0) Then Return CStr(CType((value / 1000).ToString("#,###.#") + "km", String))
-        Return CType(value.ToString("#,##0.#") + "m", String)
+        If (ToRoundDown(CType(value / 1000, Double), 0) > 0) Then Return (value / 1000).ToString("#,###.#") + "km"
+        Return value.ToString("#,##0.#") + "m"
 
     End Function
 

@@ -384,8 +384,7 @@ Public Class DBLatLon
         Try
             ExecuteReader(strSql)
             If Read() Then
-                Dim index As Integer = 0
-                iRet = GetIntegerField(index)
+                iRet = GetIntegerField(0)
             End If
             Return iRet
         Catch ex As Exception

@@ -186,7 +186,7 @@ Public MustInherit Class DBWrapper
     ''' rounds halves to even, e.g. 2.5 gives 2 and 3.5 gives 4. Values outside the Integer range
     ''' throw.
     ''' </summary>
-    Protected Function GetIntegerField(ByRef i As Integer) As Integer
+    Protected Function GetIntegerField(ByVal i As Integer) As Integer
         Try
 
             Dim vntData As Object = GetField(i)

@@ -17,12 +17,9 @@ Public Class SystemProperty
     ''' </summary>
     Shared Sub New()
 
-        Dim tmpAppPath As String = Application.StartupPath
-        AppPath = tmpAppPath
-        Dim tmpComputerName As String = Environment.MachineName
-        ComputerName = tmpComputerName
-        Dim tmpUserName As String = Environment.UserName
-        UserName = tmpUserName
+        AppPath = Application.StartupPath
+        ComputerName = Environment.MachineName
+        UserName = Environment.UserName
     End Sub
 
 End Class

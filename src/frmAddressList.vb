@@ -51,7 +51,7 @@ Public Class frmAddressList
         If (listBox.Items.Count = 0) Then Exit Sub
         ' List positions match AddressList.Address indexes because Load adds the items in the same
         ' order.
-        Dim index As System.Int32 = listBox.SelectedIndex
+        Dim index As Integer = listBox.SelectedIndex
         If (index < 0) Then Exit Sub
         '地物・グリッドデータ:住所コード
         Dim addr As ResultAnaly = DirectCast(AddressList.Address.Item(index), Mamt.ResultAnaly)

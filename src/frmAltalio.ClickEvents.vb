@@ -50,17 +50,16 @@ Partial Public Class frmAltalio
         'イベントの解放処理
         RemoveHandler Application.ApplicationExit, AddressOf Application_ApplicationExit
 
-        ' A handler is only detached from the same event it was added to. The mouse handlers go
-        ' through the Control type, so keep these casts in step with the code that attaches them.
-        ' MapButtonDown is the map's own event and is removed without a cast.
-        RemoveHandler CType(Me.altalioMap, Control).MouseUp, AddressOf Map_MouseUp
-        RemoveHandler CType(Me.altalioMap, Control).MouseDown, AddressOf Map_MouseDown
-        RemoveHandler CType(Me.altalioMap, Control).MouseMove, AddressOf Map_MouseMove
-        RemoveHandler CType(Me.altalioMap, Control).MouseClick, AddressOf Map_MouseClick
-        RemoveHandler CType(Me.altalioMap, Control).MouseWheel, AddressOf Map_MouseWheel
-        RemoveHandler CType(Me.altalioMap, Control).MouseLeave, AddressOf Map_MouseLeave
+        ' A handler is only detached from the same event it was added to, so these lines follow
+        ' the AddHandler lines in New.
+        RemoveHandler Me.altalioMap.MouseUp, AddressOf Map_MouseUp
+        RemoveHandler Me.altalioMap.MouseDown, AddressOf Map_MouseDown
+        RemoveHandler Me.altalioMap.MouseMove, AddressOf Map_MouseMove
+        RemoveHandler Me.altalioMap.MouseClick, AddressOf Map_MouseClick
+        RemoveHandler Me.altalioMap.MouseWheel, AddressOf Map_MouseWheel
+        RemoveHandler Me.altalioMap.MouseLeave, AddressOf Map_MouseLeave
         RemoveHandler Me.altalioMap.MapButtonDown, AddressOf Map_MapButtonDown
-        RemoveHandler CType(Me.altalioMap, Control).MouseDoubleClick, AddressOf Map_MouseDoubleClick
+        RemoveHandler Me.altalioMap.MouseDoubleClick, AddressOf Map_MouseDoubleClick
 
         RemoveHandler tsmiAddMapImage.Click, AddressOf ToolStripMenuItem_Click
         RemoveHandler tsmiMoveMap.Click, AddressOf ToolStripMenuItem_Click
@@ -392,7 +391,7 @@ Partial Public Class frmAltalio
                         DirectCast(customObject, TextObject).Offset = GetTextObjectOffset(DirectCast(customObject, TextObject).Title, IconType.Pin)
                         ' The whole list is handed back to the map so that it picks up the changed
                         ' title and offset.
-                        altalioMap.SetCustomData(DirectCast(_customList, ArrayList), False)
+                        altalioMap.SetCustomData(_customList, False)
                         Exit For
                     End If
                 Next
@@ -419,15 +418,14 @@ Partial Public Class frmAltalio
         GetMapScale()
 
         'コメントを縮尺で表示・非表示を決定する
-        altalioMap.SetCustomData(DirectCast(_customList, ArrayList), False)
+        altalioMap.SetCustomData(_customList, False)
     End Sub
 #End Region
 
 #Region "マウスのイベント"
 
     Private Sub Map_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
-        If e.Button = Windows.Forms.MouseButtons.Left AndAlso Me.altalioMap.MapMode = 1 Then
-            Dim rectObject As New RectangleObject
+        If e.Button = Windows.Forms.MouseButtons.Left AndAlso Me.altalioMap.MapMode = MpgMap.MapMode.CustomMode Then
             Select Case MapDrawMode
                 Case DrawMode.Rectangle
                     ' The rectangle needs both corners, and only entries 0 and 1 are read. X and Y
@@ -457,7 +455,7 @@ Partial Public Class frmAltalio
     End Sub
 
     Private Sub Map_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
-        If e.Button = Windows.Forms.MouseButtons.Left AndAlso Me.altalioMap.MapMode = 1 Then
+        If e.Button = Windows.Forms.MouseButtons.Left AndAlso Me.altalioMap.MapMode = MpgMap.MapMode.CustomMode Then
             Select Case MapDrawMode
                 Case DrawMode.Rectangle
                     '矩形

@@ -648,15 +648,11 @@ Partial Public Class frmAltalio
 
             ' Centres the map on the midpoint of the two corners, so X values 100 and 200 give
             ' 150. CInt rounds halves to even.
-            Dim centerLatLon As PointLL() = New PointLL() {New PointLL(CInt((_rectLatLonList(0).X + _rectLatLonList(1).X) / 2), CInt((_rectLatLonList(0).Y + _rectLatLonList(1).Y) / 2))}
-            Me.altalioMap.MapCenter = centerLatLon(0)
+            Me.altalioMap.MapCenter = New PointLL(CInt((_rectLatLonList(0).X + _rectLatLonList(1).X) / 2), CInt((_rectLatLonList(0).Y + _rectLatLonList(1).Y) / 2))
             Me.altalioMap.RePaint()
-            img = New Bitmap(imageWidth, imageHeight)
-            g = Graphics.FromImage(img)
 
         End If
 
-        If g IsNot Nothing Then g.Dispose() : img.Dispose()
         img = New Bitmap(imageWidth, imageHeight)
         g = Graphics.FromImage(img)
 

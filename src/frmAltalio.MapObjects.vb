@@ -318,7 +318,7 @@ Partial Public Class frmAltalio
             strCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(title)
             strHalf = strCount \ 2
             strMod = strCount Mod 2
-            lenOffset = CInt((strHalf * 6) + (strMod * 3))
+            lenOffset = (strHalf * 6) + (strMod * 3)
         End If
         Select Case type
             Case IconType.Pin

@@ -6,9 +6,9 @@ Namespace My
 
             'スレッド例外イベントをコード上でも有効化
             '(app.configのthrowExceptionOnIOSErrorの設定でも有効化できる)
-            AddHandler System.Windows.Forms.Application.ThreadException, AddressOf Me.Application_ThreadException
+            AddHandler System.Windows.Forms.Application.ThreadException, AddressOf Application_ThreadException
             'UIスレッド外の未処理例外をキャッチする場合
-            AddHandler Threading.Thread.GetDomain().UnhandledException, AddressOf Me.Application_UnhandledException
+            AddHandler Threading.Thread.GetDomain().UnhandledException, AddressOf Application_UnhandledException
 
             If Me.CommandLineArgs.Count <> 0 Then
                 ' UniqueName prefixes the settings file names below, so each UniqueName gets its
