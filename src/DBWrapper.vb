@@ -510,7 +510,7 @@ Public MustInherit Class DBWrapper
         Dim strConn As String = ""
         Try
 
-            strDataSource = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & "db\" & "C1SimDB.mdb"
+            strDataSource = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & SystemDefine.DATASOURCE
             password = "<DB_PASSWORD>"
 
             ' The settings string holds @DataSource@ and @Password@, which are replaced here.

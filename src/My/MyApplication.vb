@@ -19,17 +19,17 @@ Namespace My
                     Logger.LogWrite("起動準備スレッド開始", Logger.MessageType.Debug, Nothing)
 
                     'ウインドウ位置情報ファイルのパスを作成
-                    SystemProperty.WinPosPath = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & Utils.AddBackslashEndsWith("system", "\") + CommandLineControl.cmbInfo.UniqueName + "AltalioWindow.xml"
+                    SystemProperty.WinPosPath = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & Utils.AddBackslashEndsWith(SystemDefine.SYSTEM_DIR, "\") + CommandLineControl.cmbInfo.UniqueName + SystemDefine.WINDOW_XML
                     'ウインドウ位置情報を初期化
                     WindowPosition.InitDataSet()
                     '地図設定ファイルのパスを作成
-                    SystemProperty.MapConfigPath = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & Utils.AddBackslashEndsWith("system", "\") + CommandLineControl.cmbInfo.UniqueName + "MapConfig.xml"
+                    SystemProperty.MapConfigPath = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & Utils.AddBackslashEndsWith(SystemDefine.SYSTEM_DIR, "\") + CommandLineControl.cmbInfo.UniqueName + SystemDefine.MAP_CONFIG_XML
                     '地図設定用XMLを初期化
                     XMLMapConfig.InitXML(SystemProperty.MapConfigPath)
 
                     'パス組み立て
-                    SystemProperty.MapImageDir = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & "Jpeg\9"
-                    SystemProperty.MapIconDir = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & "Icon"
+                    SystemProperty.MapImageDir = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & SystemDefine.MAP_DIR
+                    SystemProperty.MapIconDir = Utils.AddBackslashEndsWith(SystemProperty.AppPath, "\") & SystemDefine.MAP_ICON_DIR
                 Else
                     MessageBox.Show("コマンドラインの取得に失敗しました。", "警告", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     ' Exit code 1 ends the process before the main form is created, so the
