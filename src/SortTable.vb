@@ -63,7 +63,6 @@ Public Class SortTable
                     Else
                         isUnchanged = True
                     End If
-                    Exit Select
 
                 Case SortType.Up
                     If Not rowIndex = 0 Then
@@ -82,7 +81,6 @@ Public Class SortTable
                     Else
                         isUnchanged = True
                     End If
-                    Exit Select
 
                 Case SortType.Down
                     If Not (rowIndex = (dtOld.Rows.Count - 1)) Then
@@ -101,7 +99,6 @@ Public Class SortTable
                     Else
                         isUnchanged = True
                     End If
-                    Exit Select
 
                 Case SortType.Bottom
                     If Not (rowIndex = (dtOld.Rows.Count - 1)) Then
@@ -116,7 +113,6 @@ Public Class SortTable
                     Else
                         isUnchanged = True
                     End If
-                    Exit Select
             End Select
         End If
         If (isUnchanged) Then Return dtOld

@@ -1,7 +1,6 @@
 Imports MpgCommon
 Imports MpgMap
 Imports MpgCustom
-Imports C_AltalioSim.CMN_Common
 Imports MpgTransform
 
 

@@ -1,6 +1,5 @@
 Option Strict On
 
-Imports Mamt.Dto
 Imports MpgCommon
 Imports MpgCustom
 Imports MpgCustom.MpgCustomEnum
